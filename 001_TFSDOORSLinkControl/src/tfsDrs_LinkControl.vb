@@ -303,8 +303,8 @@ Public Class tfsDrs_LinkControl
                     atr = chNode.Attributes
                     ' Each child element must carry Name and Value attributes. A missing one makes
                     ' .Value throw, and nothing here catches it.
-                    key = atr.Item("Name").Value.ToString
-                    val = atr.Item("Value").Value.ToString
+                    key = atr.ItemOf("Name").Value.ToString
+                    val = atr.ItemOf("Value").Value.ToString
                     addItemToForm(tfsdrs_lcListView2, key, val, "", "", 2)
                 Next
 
@@ -351,8 +351,8 @@ Public Class tfsDrs_LinkControl
 
             For Each chNode As XmlNode In childNode.ChildNodes
                 atr = chNode.Attributes
-                key = atr.Item("Name").Value.ToString
-                val = atr.Item("Value").Value.ToString
+                key = atr.ItemOf("Name").Value.ToString
+                val = atr.ItemOf("Value").Value.ToString
                 addItemToForm(tfsdrs_ListView1, key, val, "", "", 2)
             Next
 
@@ -431,8 +431,8 @@ Public Class tfsDrs_LinkControl
 
                 For Each chNode As XmlNode In childNode.ChildNodes
                     atr = chNode.Attributes
-                    atrName = atr.Item("Name").Value.ToString
-                    atrValue = atr.Item("Value").Value.ToString
+                    atrName = atr.ItemOf("Name").Value.ToString
+                    atrValue = atr.ItemOf("Value").Value.ToString
                     addItemToForm(tfsdrs_ListView1, atrName, atrValue, "", "", 2)
 
                     'Synchronize Dialog

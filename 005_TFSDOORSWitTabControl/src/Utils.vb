@@ -62,10 +62,10 @@ Module Utils
     End Function
 
     ''' <summary>
-    ''' All five arguments must be non-Nothing; pass "" for unused lines, which are then dropped.
+    ''' The arguments must be non-Nothing; lines left out or passed as "" are dropped.
     ''' Width is the longest message.
     ''' </summary>
-    Public Function centerMsg(ByRef msg1 As String, ByRef msg2 As String, ByRef msg3 As String, ByRef msg4 As String, ByRef msg5 As String) As String
+    Public Function centerMsg(ByRef msg1 As String, ByRef msg2 As String, Optional ByRef msg3 As String = "", Optional ByRef msg4 As String = "", Optional ByRef msg5 As String = "") As String
         Dim mlen As Integer
         Dim newString As String = ""
         mlen = msg1.Length
@@ -97,7 +97,7 @@ Module Utils
         Return newString
     End Function
 
-    Public Sub myMsgBox(ByRef msg1 As String, ByRef msg2 As String, ByRef msg3 As String, ByRef msg4 As String, ByRef msg5 As String)
+    Public Sub myMsgBox(ByRef msg1 As String, ByRef msg2 As String, Optional ByRef msg3 As String = "", Optional ByRef msg4 As String = "", Optional ByRef msg5 As String = "")
         Dim mlen As Integer
         Dim newString As String = ""
         mlen = msg1.Length

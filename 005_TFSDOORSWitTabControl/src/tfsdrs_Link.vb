@@ -227,8 +227,8 @@ Public Class tfsdrs_Link
         Else
             Dim attribs As XmlAttributeCollection
             attribs = xml_doc.DocumentElement.Attributes
-            sUrl = attribs.Item("URL").Value
-            linkName = attribs.Item("LinkType").Value
+            sUrl = attribs.ItemOf("URL").Value
+            linkName = attribs.ItemOf("LinkType").Value
         End If
 
         'try to find link type in doc
@@ -450,8 +450,8 @@ Public Class tfsdrs_Link
             attribs = drsXml.DocumentElement.Attributes
             ' A missing attribute or a value CBool cannot convert throws, and the exception is
             ' reported by the catch below.
-            bCanWrite = CBool(attribs.Item("CanWrite").Value)
-            bIsDeleted = CBool(attribs.Item("IsDeleted").Value)
+            bCanWrite = CBool(attribs.ItemOf("CanWrite").Value)
+            bIsDeleted = CBool(attribs.ItemOf("IsDeleted").Value)
             ' The soft-delete check comes before the write check, so a deleted object reports
             ' deletion even when it is also read-only.
             If bIsDeleted Then

@@ -128,7 +128,7 @@ Public Class tfsdrs_Manager
 
         ' This runs outside the Try, so a document without a URL attribute throws to the caller
         ' instead of returning False.
-        drsUrl = xml_doc.DocumentElement.Attributes.Item("URL").Value.ToString
+        drsUrl = xml_doc.DocumentElement.Attributes.ItemOf("URL").Value.ToString
 
         ' An existing identical link counts as success. It returns True without creating anything
         ' and leaves the reason in errMsg.
@@ -612,6 +612,7 @@ badExit:
             End If
         End If
         Cursor.Current = Cursors.Default
+        Return success
     End Function
 End Class
     ''' <summary>

@@ -20,7 +20,7 @@ Partial Public Class tfsdrs_WitTabControl
     ''' Sets the flag polled by the multi-link delete loop and also forwards the cancel to the
     ''' manager.
     ''' </summary>
-    Private Sub doCancel()
+    Public Sub doCancel()
         _cancelPressed = True
         _manager.doCancel()
     End Sub

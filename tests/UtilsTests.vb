@@ -1,0 +1,28 @@
+Imports TFS_DOORS_WitTabControl
+
+''' <summary>Part 005: the shared rules the jobs rest on.</summary>
+Public Class UtilsTests
+    <Fact>
+    Public Sub CenterMsg_TakesTwoToFiveLinesAndDropsEmptyOnes()
+        Assert.Equal("  ab" & vbCrLf & "abcdef", Utils.centerMsg("ab", "abcdef"))
+        Assert.Equal("a" & vbCrLf & "b", Utils.centerMsg("a", "", "b"))
+    End Sub
+
+    <Fact>
+    Public Sub EscapeChars_MakesADxlStringLiteral()
+        Assert.Equal("a\\b\""c" & vbLf & "d", Utils.escapeChars("a\b""c" & vbCrLf & "d"))
+    End Sub
+
+    <Fact>
+    Public Sub DoorsErrors_GoToErrMsg()
+        Dim h As New Host
+        Dim drs As New tfsdrs_Doors(Nothing)
+        Dim errMsg As String = ""
+        Assert.Equal("", drs.getRequirementInfo("doors://localhost/none", 2, errMsg))
+        Assert.StartsWith("ERROR: ", errMsg)
+        errMsg = "kept"
+        Assert.Contains("Object Id=""BR-1""", drs.getRequirementInfo(h.Url(1), 2, errMsg).Replace("Name=""Object Id"" Value", "Object Id"))
+        Assert.Equal("kept", errMsg)
+        Assert.Equal({"Object Id", "Module", "Object Heading", "Object Text", "Priority"}, drs.staticList.Cast(Of String).ToArray)
+    End Sub
+End Class
