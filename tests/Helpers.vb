@@ -21,7 +21,9 @@ Public Class Host
             w.Close()
         Next
         WorkItemWindow.RegisteredControls.Clear()
+        WorkItemWindow.RegisteredControls.Add(New KeyValuePair(Of String, Type)("", GetType(TFS_DOORS_WitHeaderControl.tfsdrs_WitHeaderControl)))
         WorkItemWindow.RegisteredControls.Add(New KeyValuePair(Of String, Type)("DOORS Links", GetType(TFS_DOORS_WitTabControl.tfsdrs_WitTabControl)))
+        WorkItemWindow.RegisteredLinkDialogs("DoorsLinkType") = GetType(TFS_DOORS_LinkControl.tfsDrs_LinkControl)
     End Sub
 
     ''' <summary>Opens a work item in the work item window, as the host shows it.</summary>
@@ -93,6 +95,12 @@ Public Module Reflect
         Return String.Join(vbLf, Application.OpenForms.OfType(Of TFS_DOORS_WitTabControl.tfsdrs_ReportDialog).Select(Function(r) r.tfsdrs_ReportDialogTextBox.Text))
     End Function
 
+    ''' <summary>The text a tooltip shows.</summary>
+    Public Function ToolTipText(ByVal tip As ToolTip) As String
+        Dim window = CType(GetType(ToolTip).GetField("tooltip_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(tip), Control)
+        Return window.Text
+    End Function
+
     Public Sub CloseReports()
         For Each r In Application.OpenForms.OfType(Of TFS_DOORS_WitTabControl.tfsdrs_ReportDialog).ToList
             r.Close()
@@ -110,7 +118,9 @@ Public Class DropOnDoors
     Public Sub New(ByVal target As DoorsObject)
         _target = target
     End Sub
+    Public Drags As Integer
     Public Function DoDragDrop(ByVal data As Object, ByVal allowed As DragDropEffects) As DragDropEffects
+        Drags += 1
         Dragged = CStr(data)
         Return DoorsState.Current.DropOn(_target, Dragged)
     End Function

@@ -1,0 +1,48 @@
+Option Strict On
+Option Explicit On
+
+Namespace My.Resources
+
+    '''<summary>
+    '''  A strongly-typed resource class, for looking up localized strings, etc.
+    '''</summary>
+    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    resourceMan = New Global.System.Resources.ResourceManager("TFS_DOORS_LinkControl.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property outlink() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("outlink"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property increase12() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("increase12"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property decrease11() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("decrease11"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property doors() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("doors"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace
