@@ -440,6 +440,7 @@ Private _menuFrm As tfsdrs_MenuForm
                     Me._menuFrm = New tfsdrs_MenuForm(Me)
                     Me._menuFrm.Show()
                     Me._menuFrm.setActiveDocument(Me.getActiveDocument())
+                    initGood = True
                 Else
                     Dim queryName As String = ""
                     Dim query As String = "SELECT [System.Rev], [System.AreaPath], [System.Id], [System.WorkItemType], [System.State], [System.AssignedTo], [System.Title] FROM WorkItems WHERE [System.TeamProject] = @project ORDER BY [System.AreaPath]"

@@ -534,13 +534,13 @@ Public Class tfsdrs_mainFrm
     Private Sub tfsdrs_mainfrm__FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling keeps the form from closing through any close request.
         e.Cancel = True
-        Me.Finalize()
+        Me.Hide()
     End Sub
 
 
 
     Private Sub tfsdrs_CloseBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tfsdrs_CloseBtn.Click
-        Me.Finalize()
+        Me.Hide()
     End Sub
 
     ''' <summary>

@@ -375,6 +375,7 @@ Public Class tfsdrs_drsProxyWit
                 Me._proxyObj = PrxyDoc.Item
 
             End If
+            synchronizeProxy = True
         Finally
             ' The document is released even if loading or saving throws.
             PrxyDoc.Release(Me)

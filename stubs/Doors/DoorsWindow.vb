@@ -1,7 +1,7 @@
 ' Stand-in for the DOORS module window: lists the objects of the DOORS stand-in's database with
 ' their attributes and TFS links. Selecting objects makes them DOORS's current and selected ones,
 ' an object can be dragged out (its URL as text), and a work item URI dropped on an object makes
-' that object the pending result (the drop answers Copy).
+' that object the pending result (the drop answers Copy); so does dragging it out.
 Imports System.Windows.Forms
 
 Namespace DoorsStandIn
@@ -26,11 +26,18 @@ Namespace DoorsStandIn
             ObjectList.Columns.Add("TFS Links", 200)
             Controls.Add(ObjectList)
             AddHandler ObjectList.SelectedIndexChanged, Sub() If Not _displaying Then _state.SelectObjects(ObjectList.SelectedItems.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, DoorsObject)))
-            AddHandler ObjectList.ItemDrag, Sub(s, e) ObjectList.DoDragDrop(CType(CType(e.Item, ListViewItem).Tag, DoorsObject).Url, DragDropEffects.Copy)
+            AddHandler ObjectList.ItemDrag, AddressOf DragObjectOut
             AddHandler ObjectList.DragOver, AddressOf DragOverObject
             AddHandler ObjectList.DragDrop, Sub(s, e) e.Effect = _state.DropOn(ObjectAt(e), CStr(e.Data.GetData(DataFormats.Text)))
             AddHandler state.Changed, Sub() If Not IsDisposed Then Display()
             Display()
+        End Sub
+
+        ''' <summary>An object dragged out: its URL as text, and it becomes the pending result.</summary>
+        Private Sub DragObjectOut(ByVal sender As Object, ByVal e As ItemDragEventArgs)
+            Dim obj As DoorsObject = CType(CType(e.Item, ListViewItem).Tag, DoorsObject)
+            _state.PendingResult = obj
+            ObjectList.DoDragDrop(obj.Url, DragDropEffects.Copy)
         End Sub
 
         Private Function ObjectAt(ByVal e As DragEventArgs) As DoorsObject
