@@ -39,9 +39,9 @@ Public Class Ide
         Return Application.OpenForms.OfType(Of tfsdrs_MenuForm).LastOrDefault
     End Function
 
-    ''' <summary>Show Interface Dialog (the designer hides that button, so its handler is called).</summary>
+    ''' <summary>Clicks the menu window's Show Interface Dialog.</summary>
     Public Function ShowInterface(ByVal menu As tfsdrs_MenuForm) As tfsdrs_mainFrm
-        CallHandler(menu, "tfsdrs_ShowMain_Click", menu.tfsdrs_ShowMain, EventArgs.Empty)
+        menu.tfsdrs_ShowMain.PerformClick()
         Return Application.OpenForms.OfType(Of tfsdrs_mainFrm).Single
     End Function
 

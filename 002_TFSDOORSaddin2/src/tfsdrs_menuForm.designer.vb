@@ -453,14 +453,14 @@ Partial Class tfsdrs_MenuForm
         'tfsdrs_ShowMain
         '
         Me.tfsdrs_ShowMain.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.tfsdrs_ShowMain.Enabled = False
-        Me.tfsdrs_ShowMain.Location = New System.Drawing.Point(4, 215)
+        Me.tfsdrs_ShowMain.Enabled = True
+        Me.tfsdrs_ShowMain.Location = New System.Drawing.Point(4, 221)
         Me.tfsdrs_ShowMain.Name = "tfsdrs_ShowMain"
-        Me.tfsdrs_ShowMain.Size = New System.Drawing.Size(126, 21)
+        Me.tfsdrs_ShowMain.Size = New System.Drawing.Size(90, 21)
         Me.tfsdrs_ShowMain.TabIndex = 24
         Me.tfsdrs_ShowMain.Text = "Show Interface Dialog ..."
         Me.tfsdrs_ShowMain.UseVisualStyleBackColor = True
-        Me.tfsdrs_ShowMain.Visible = False
+        Me.tfsdrs_ShowMain.Visible = True
         '
         'tfsdrsMenu_ProgressBar1
         '

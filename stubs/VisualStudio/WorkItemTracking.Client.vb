@@ -386,6 +386,8 @@ Namespace Microsoft.TeamFoundation.WorkItemTracking.Client
 
         Private ReadOnly _records As New SortedDictionary(Of Integer, Record)
         Public ReadOnly Projects As New List(Of Project)
+        ''' <summary>The saved queries: their names and the ids of the work items they find.</summary>
+        Public ReadOnly Queries As New Dictionary(Of String, Integer())
         Public ReadOnly Property RegisteredLinkTypes As New RegisteredLinkTypeCollection
         Public ReadOnly Property TeamFoundationServer As Microsoft.TeamFoundation.Client.TeamFoundationServer
 
@@ -431,6 +433,9 @@ Namespace Microsoft.TeamFoundation.WorkItemTracking.Client
                     Next
                     _records(r.Id) = r
                 Next
+            Next
+            For Each q As XmlElement In root.SelectNodes("query")
+                Queries(q.GetAttribute("name")) = q.GetAttribute("ids").Split(" "c).Select(Function(i) CInt(i)).ToArray
             Next
         End Sub
 
