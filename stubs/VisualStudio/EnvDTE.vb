@@ -98,27 +98,12 @@ Namespace EnvDTE
         End Function
     End Class
 
+    ''' <summary>The commands, by full name or 1-based index.</summary>
     Public Class Commands
-        Implements IEnumerable
-        Protected ReadOnly List As New List(Of Command)
+        Inherits VisualStudioStandIn.NamedCollection(Of Command)
         Friend Sub New()
+            MyBase.New(Function(c, name) c.Name = name)
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-        ''' <summary>A command by its full name or 1-based index.</summary>
-        Default Public ReadOnly Property Item(ByVal index As Object) As Command
-            Get
-                Dim c As Command = If(TypeOf index Is String, List.Find(Function(x) x.Name = CStr(index)), List(CInt(index) - 1))
-                If c Is Nothing Then Throw New ArgumentException("Command """ & CStr(index) & """ does not exist")
-                Return c
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.GetEnumerator()
-        End Function
     End Class
 
     Public Class StatusBar
@@ -149,17 +134,12 @@ Namespace EnvDTE
     End Class
 
     Public Class Documents
-        Implements IEnumerable
+        Inherits VisualStudioStandIn.NamedCollection(Of Document)
         Private ReadOnly _dte As DTE
-        Friend ReadOnly List As New List(Of Document)
         Friend Sub New(ByVal dte As DTE)
+            MyBase.New(Function(d, name) d.FullName = name)
             _dte = dte
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
         ''' <summary>The host's part: opens (or finds) the document named fullName and makes it active.</summary>
         Public Function Open(ByVal fullName As String) As Document
             Dim d As Document = List.Find(Function(x) x.FullName = fullName)
@@ -169,9 +149,6 @@ Namespace EnvDTE
             End If
             d.Activate()
             Return d
-        End Function
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.GetEnumerator()
         End Function
     End Class
 
@@ -184,22 +161,12 @@ Namespace EnvDTE
         Public ReadOnly Property ObjectKind As String
     End Class
 
+    ''' <summary>The windows, by kind (a GUID), caption or 1-based index.</summary>
     Public Class Windows
-        Implements IEnumerable
-        Friend ReadOnly List As New List(Of Window)
-        ''' <summary>A window by its kind (a GUID), caption or 1-based index.</summary>
-        Default Public ReadOnly Property Item(ByVal index As Object) As Window
-            Get
-                Dim w As Window = If(TypeOf index Is String,
-                    List.Find(Function(x) String.Equals(x.ObjectKind, CStr(index), StringComparison.OrdinalIgnoreCase) OrElse x.Caption = CStr(index)),
-                    List(CInt(index) - 1))
-                If w Is Nothing Then Throw New ArgumentException("Window " & CStr(index) & " does not exist")
-                Return w
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.GetEnumerator()
-        End Function
+        Inherits VisualStudioStandIn.NamedCollection(Of Window)
+        Friend Sub New()
+            MyBase.New(Function(w, name) String.Equals(w.ObjectKind, name, StringComparison.OrdinalIgnoreCase) OrElse w.Caption = name)
+        End Sub
     End Class
 
     Public Class OutputWindowPane
@@ -223,34 +190,18 @@ Namespace EnvDTE
     End Class
 
     Public Class OutputWindowPanes
-        Implements IEnumerable
+        Inherits VisualStudioStandIn.NamedCollection(Of OutputWindowPane)
         Private ReadOnly _window As OutputWindow
-        Private ReadOnly _list As New List(Of OutputWindowPane)
         Friend Sub New(ByVal window As OutputWindow)
+            MyBase.New(Function(p, name) p.Name = name)
             _window = window
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-        ''' <summary>A pane by its name or 1-based index.</summary>
-        Default Public ReadOnly Property Item(ByVal index As Object) As OutputWindowPane
-            Get
-                Dim p As OutputWindowPane = If(TypeOf index Is String, _list.Find(Function(x) x.Name = CStr(index)), _list(CInt(index) - 1))
-                If p Is Nothing Then Throw New ArgumentException("Pane " & CStr(index) & " does not exist")
-                Return p
-            End Get
-        End Property
         ''' <summary>Adds a new pane, even when one of that name exists, as Visual Studio does.</summary>
         Public Function Add(ByVal Name As String) As OutputWindowPane
             Dim p As New OutputWindowPane(_window, Name)
-            _list.Add(p)
+            List.Add(p)
             _window.OnPaneChanged(p)
             Return p
-        End Function
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
         End Function
     End Class
 
@@ -412,30 +363,16 @@ Namespace Microsoft.VisualStudio.CommandBars
         Public ReadOnly Property CommandBar As CommandBar
     End Class
 
-    ''' <summary>The controls of a command bar, in menu order.</summary>
+    ''' <summary>The controls of a command bar, in menu order, by caption or 1-based index.</summary>
     Public Class CommandBarControls
-        Implements IEnumerable
-        Private ReadOnly _list As New List(Of CommandBarControl)
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-        ''' <summary>A control by its caption or 1-based index.</summary>
-        Default Public ReadOnly Property Item(ByVal index As Object) As CommandBarControl
-            Get
-                Dim c As CommandBarControl = If(TypeOf index Is String, _list.Find(Function(x) x.Caption = CStr(index)), _list(CInt(index) - 1))
-                If c Is Nothing Then Throw New ArgumentException("Control " & CStr(index) & " does not exist")
-                Return c
-            End Get
-        End Property
+        Inherits VisualStudioStandIn.NamedCollection(Of CommandBarControl)
+        Friend Sub New()
+            MyBase.New(Function(c, name) c.Caption = name)
+        End Sub
         ''' <summary>Puts a control at a 1-based position (the end when past it).</summary>
         Friend Sub Insert(ByVal position As Integer, ByVal c As CommandBarControl)
-            _list.Insert(Math.Max(0, Math.Min(position - 1, _list.Count)), c)
+            List.Insert(Math.Max(0, Math.Min(position - 1, List.Count)), c)
         End Sub
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
     End Class
 
     Public Class CommandBar
@@ -448,25 +385,15 @@ Namespace Microsoft.VisualStudio.CommandBars
 
     ''' <summary>The IDE's command bars: the "MenuBar" with its File, Tools and Help menus.</summary>
     Public Class CommandBars
-        Implements IEnumerable
-        Private ReadOnly _bars As New List(Of CommandBar)
+        Inherits VisualStudioStandIn.NamedCollection(Of CommandBar)
         Friend Sub New()
+            MyBase.New(Function(b, name) b.Name = name)
             Dim menuBar As New CommandBar("MenuBar")
             For Each caption As String In {"File", "Tools", "Help"}
-                menuBar.Controls.Insert(menuBar.Controls.Count + 1, New CommandBarPopup(caption))
+                menuBar.Controls.List.Add(New CommandBarPopup(caption))
             Next
-            _bars.Add(menuBar)
+            List.Add(menuBar)
         End Sub
-        Default Public ReadOnly Property Item(ByVal index As Object) As CommandBar
-            Get
-                Dim b As CommandBar = If(TypeOf index Is String, _bars.Find(Function(x) x.Name = CStr(index)), _bars(CInt(index) - 1))
-                If b Is Nothing Then Throw New ArgumentException("Command bar " & CStr(index) & " does not exist")
-                Return b
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _bars.GetEnumerator()
-        End Function
     End Class
 
 End Namespace
@@ -486,6 +413,30 @@ Namespace Microsoft.VisualStudio.TeamFoundation
             ActiveProjectContext = New ProjectContextExt(projectName)
         End Sub
         Public ReadOnly Property ActiveProjectContext As ProjectContextExt
+    End Class
+
+End Namespace
+
+Namespace VisualStudioStandIn
+
+    ''' <summary>A collection of the automation model: an item by its name or 1-based index.</summary>
+    Public MustInherit Class NamedCollection(Of T As Class)
+        Implements IEnumerable
+        Friend ReadOnly List As New List(Of T)
+        Private ReadOnly _isNamed As Func(Of T, String, Boolean)
+        Protected Sub New(ByVal isNamed As Func(Of T, String, Boolean))
+            _isNamed = isNamed
+        End Sub
+        Default Public ReadOnly Property Item(ByVal index As Object) As T
+            Get
+                Dim found As T = If(TypeOf index Is String, List.Find(Function(x) _isNamed(x, CStr(index))), List(CInt(index) - 1))
+                If found Is Nothing Then Throw New ArgumentException(CStr(index) & " does not exist")
+                Return found
+            End Get
+        End Property
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return List.GetEnumerator()
+        End Function
     End Class
 
 End Namespace
