@@ -267,6 +267,8 @@ Namespace Microsoft.TeamFoundation.WorkItemTracking.Client
                     _links.Add(l.Copy())
                 Next
             End If
+            Fields("Id").Value = Id.ToString
+            Fields("Rev").Value = Rev.ToString
             Fields("Work Item Type").Value = Type.Name
             Fields("Team Project").Value = Type.Project.Name
             _loading = False
