@@ -179,11 +179,6 @@ Namespace Microsoft.TeamFoundation.WorkItemTracking.Client
                 Return f
             End Get
         End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _fields.Count
-            End Get
-        End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _fields.GetEnumerator()
         End Function
@@ -364,9 +359,6 @@ Namespace Microsoft.TeamFoundation.WorkItemTracking.Client
 
         Public Sub SyncToLatest()
             If Id > 0 Then Load(Store.GetRecord(Id))
-        End Sub
-
-        Public Sub Open()
         End Sub
 
         Public Sub PartialOpen()

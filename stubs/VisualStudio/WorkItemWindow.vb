@@ -18,6 +18,7 @@ Namespace VisualStudioStandIn
         ''' <summary>Link dialog controls by link type name.</summary>
         Public Shared ReadOnly RegisteredLinkDialogs As New Dictionary(Of String, Type)
         Private Shared ReadOnly _open As New List(Of WorkItemWindow)
+        Private Const DoorsLinkType As String = "DoorsLinkType"
 
         Private ReadOnly _service As DocumentService
         Public ReadOnly Property Document As IWorkItemDocument
@@ -53,7 +54,7 @@ Namespace VisualStudioStandIn
             Dim save As New Button With {.Text = "Save"}
             Dim addLink As New Button With {.Text = "Add DOORS Link...", .AutoSize = True}
             AddHandler save.Click, Sub() SaveItem()
-            AddHandler addLink.Click, Sub() OpenLink(Nothing, Utils_DoorsLinkType)
+            AddHandler addLink.Click, Sub() OpenLink(Nothing, DoorsLinkType)
             buttons.Controls.AddRange({save, addLink})
             FieldList.Columns.Add("Field", 160)
             FieldList.Columns.Add("Value", 520)
@@ -88,8 +89,6 @@ Namespace VisualStudioStandIn
             AddHandler document.Saved, AddressOf DocumentSaved
             Display()
         End Sub
-
-        Private Const Utils_DoorsLinkType As String = "DoorsLinkType"
 
         Private Sub DocumentSaved(ByVal sender As Object, ByVal e As EventArgs)
             If Not IsDisposed Then Display()
