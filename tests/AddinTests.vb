@@ -159,7 +159,7 @@ Public Class AddinTests
 
             h.Doors.SelectObjects({})
             Start(menu, 1)
-            Assert.Contains("No DOORS Objects could be selected.", boxes.Last)
+            Assert.Contains("No DOORS objects selected", boxes.Last)
         End Using
     End Sub
 
@@ -184,6 +184,11 @@ Public Class AddinTests
             Assert.Contains("Created 2 New Links ...", boxes.Last)
             Assert.Equal({2, 1, 3}, h.Doors.Objects(3).Links.Select(Function(l) l.WitId))
             Assert.Contains(DoorsLinks(h.Store.GetWorkItem(3)), Function(l) l.LinkedArtifactUri = h.Url(4))
+
+            h.Doors.SelectObjects({})
+            Start(menu, 2)
+            Assert.Contains("No current DOORS object", boxes.Last)
+            Assert.Contains("Unable to get Selected DOORS object...", boxes.Last)
         End Using
     End Sub
 

@@ -74,19 +74,25 @@ Public Class TabControlTests
     End Sub
 
     <Fact>
-    Public Sub DragHeaderLabelOntoDoorsObject_MakesTheLinks()
+    Public Sub DragHeaderLabelOntoDoorsObject_MakesTheLinksOrSaysWhyNot()
         Dim h As New Host
         Dim tab = TabOf(h.Show(2))
+        Dim move As New MouseEventArgs(MouseButtons.Left, 0, 5, 5, 0)
         Dim drop As New DropOnDoors(h.Doors.Objects(3))
         Using boxes As New MessageBoxes
-            CallHandler(tab, "Label1_MouseMove", drop, New MouseEventArgs(MouseButtons.Left, 0, 5, 5, 0))
+            CallHandler(tab, "Label1_MouseMove", New DropOnDoors(h.Doors.Objects(5)), move)
+            Assert.Equal("Unable to create link - No Write access to DOORS object...", boxes.Last)
+            CallHandler(tab, "Label1_MouseMove", New DropOnDoors(h.Doors.Objects(4)), move)
+            Assert.Equal("Unable to create link - DOORS Object is Soft Deleted...", boxes.Last)
+            Assert.Empty(h.Store.GetWorkItem(2).Links)
+            CallHandler(tab, "Label1_MouseMove", drop, move)
             Assert.Equal("vstfs:///WorkItemTracking/WorkItem/2", drop.Dragged)
             Assert.Contains("TFS Link Created Successfully....", boxes.Last)
             Assert.Contains("DOORS Link Created Successfully....", boxes.Last)
         End Using
         Assert.Equal(h.Url(4), CType(h.Store.GetWorkItem(2).Links.Single, ExternalLink).LinkedArtifactUri)
         Assert.Equal(2, h.Doors.Objects(3).Links.Single.WitId)
-        Assert.Null(h.Doors.PendingResult)
+        Assert.Empty(h.Doors.Objects(5).Links)
     End Sub
 
     <Fact>

@@ -81,9 +81,7 @@ Namespace DoorsStandIn
                     Next
                     Return objs.ToString
                 Case "tfsdrsResult"
-                    Dim pending As DoorsObject = s.PendingResult
-                    s.PendingResult = Nothing
-                    Return If(pending Is Nothing, "", pending.ToXml(False).ToString)
+                    Return If(s.PendingResult Is Nothing, "", s.PendingResult.ToXml(False).ToString)
                 Case "tfsdrsCreateLink"
                     s.Find(CStr(a(0))).AddLink(CInt(a(1)), CStr(a(2)), CStr(a(3)))
                     Return "OK"

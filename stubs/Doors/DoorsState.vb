@@ -96,12 +96,14 @@ Namespace DoorsStandIn
             Return o
         End Function
 
-        ''' <summary>1: the current object, 2: the selected ones, 3: all objects of the current module.</summary>
+        ''' <summary>1: the current object, 2: the selected ones (an error when there is none), 3: all objects of the current module.</summary>
         Public Function Selection(ByVal which As Integer) As List(Of DoorsObject)
             Select Case which
                 Case 1
-                    Return If(CurrentObject Is Nothing, New List(Of DoorsObject), New List(Of DoorsObject) From {CurrentObject})
+                    If CurrentObject Is Nothing Then Throw New InvalidOperationException("No current DOORS object")
+                    Return New List(Of DoorsObject) From {CurrentObject}
                 Case 2
+                    If SelectedObjects.Count = 0 Then Throw New InvalidOperationException("No DOORS objects selected")
                     Return SelectedObjects.ToList
                 Case Else
                     Dim moduleName As String = If(CurrentObject Is Nothing, Objects(0).ModuleName, CurrentObject.ModuleName)
@@ -116,11 +118,13 @@ Namespace DoorsStandIn
             CurrentObject = SelectedObjects.FirstOrDefault
         End Sub
 
-        ''' <summary>Text dropped on an object: a work item URI makes it the pending result.</summary>
+        ''' <summary>
+        ''' Text dragged over an object: a work item URI is accepted (Copy) and the object is the pending
+        ''' result from that moment, as the dragging side reads it as soon as its drag ends.
+        ''' </summary>
         Public Function DropOn(ByVal target As DoorsObject, ByVal data As String) As DragDropEffects
-            If target Is Nothing OrElse Not data.StartsWith("vstfs:", StringComparison.OrdinalIgnoreCase) Then Return DragDropEffects.None
+            If target Is Nothing OrElse data Is Nothing OrElse Not data.StartsWith("vstfs:", StringComparison.OrdinalIgnoreCase) Then Return DragDropEffects.None
             PendingResult = target
-            SelectObjects({target})
             Return DragDropEffects.Copy
         End Function
 

@@ -1,7 +1,7 @@
 ' Stand-in for the DOORS module window: lists the objects of the DOORS stand-in's database with
 ' their attributes and TFS links. Selecting objects makes them DOORS's current and selected ones,
-' an object can be dragged out (its URL as text), and a work item URI dropped on an object makes
-' that object the pending result (the drop answers Copy); so does dragging it out.
+' an object can be dragged out (its URL as text), and a work item URI dragged over an object makes
+' that object the pending result from the moment it answers Copy; so does dragging it out.
 Imports System.Windows.Forms
 
 Namespace DoorsStandIn
@@ -28,7 +28,7 @@ Namespace DoorsStandIn
             AddHandler ObjectList.SelectedIndexChanged, Sub() If Not _displaying Then _state.SelectObjects(ObjectList.SelectedItems.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, DoorsObject)))
             AddHandler ObjectList.ItemDrag, AddressOf DragObjectOut
             AddHandler ObjectList.DragOver, AddressOf DragOverObject
-            AddHandler ObjectList.DragDrop, Sub(s, e) e.Effect = _state.DropOn(ObjectAt(e), CStr(e.Data.GetData(DataFormats.Text)))
+            AddHandler ObjectList.DragDrop, AddressOf DropOnObject
             AddHandler state.Changed, Sub() If Not IsDisposed Then Display()
             Display()
         End Sub
@@ -46,10 +46,15 @@ Namespace DoorsStandIn
             Return If(item Is Nothing, Nothing, CType(item.Tag, DoorsObject))
         End Function
 
+        ''' <summary>Copy over an object for a work item URI; the object is then the pending result.</summary>
         Private Sub DragOverObject(ByVal sender As Object, ByVal e As DragEventArgs)
-            Dim text As String = CStr(e.Data.GetData(DataFormats.Text))
-            Dim target As DoorsObject = ObjectAt(e)
-            e.Effect = If(target IsNot Nothing AndAlso text IsNot Nothing AndAlso text.StartsWith("vstfs:"), DragDropEffects.Copy, DragDropEffects.None)
+            e.Effect = _state.DropOn(ObjectAt(e), CStr(e.Data.GetData(DataFormats.Text)))
+        End Sub
+
+        ''' <summary>The drop itself only selects the object that took it.</summary>
+        Private Sub DropOnObject(ByVal sender As Object, ByVal e As DragEventArgs)
+            e.Effect = _state.DropOn(ObjectAt(e), CStr(e.Data.GetData(DataFormats.Text)))
+            If e.Effect = DragDropEffects.Copy Then _state.SelectObjects({ObjectAt(e)})
         End Sub
 
         ''' <summary>One row an object: its attributes, whether it is deleted or read-only, its links.</summary>
