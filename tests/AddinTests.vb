@@ -311,7 +311,7 @@ Public Class AddinTests
         Using ide As New Ide, boxes As New MessageBoxes
             Dim h = ide.Host
             ide.Connect.createWorkItem()
-            Assert.Equal("created..7", boxes.Last)
+            Assert.Equal("created..8", boxes.Last)
             Assert.Equal({"DoorsProxy", "Braking"}, {h.Store.GetWorkItem(7).Type.Name, h.Store.GetWorkItem(7).Project.Name})
 
             ide.Connect.doorsNavigate(5)

@@ -17,13 +17,17 @@ Public Class LinkControlTests
     End Function
 
     <Fact>
-    Public Sub Open_ListsUrlAndImportedAttributesFromTheProxy_AddModeRefuses()
+    Public Sub Open_ListsUrlAndImportedAttributesFromTheProxy_OkKeepsTheLink_AddModeRefuses()
         Dim h As New Host
         Dim ctl = OpenLink(h)
         Assert.Equal({"URL", "Object Id", "Module", "Object Heading", "Object Text", "Priority"}, Cells(ctl.tfsdrs_lcListView, 0))
-        Assert.Equal({"", "BR-1", "/Automotive/Braking Requirements", "", "The vehicle shall stop within 45 m from 100 km/h.", "Medium"}, Cells(ctl.tfsdrs_lcListView, 1))
+        Assert.Equal({h.Url(1), "BR-1", "/Automotive/Braking Requirements", "", "The vehicle shall stop within 45 m from 100 km/h.", "Medium"}, Cells(ctl.tfsdrs_lcListView, 1))
         Assert.Equal("DoorsLinkType", ctl.GetDisplayName("anything"))
-        Assert.Same(h.Show(1).Document.Item.Links(0), ctl.GetUpdatedLink)
+        Dim w = h.Show(1)
+        Dim lnk = w.Document.Item.Links(0)
+        ctl.FindForm.AcceptButton.PerformClick()
+        Assert.Same(lnk, w.Document.Item.Links(0))
+        Assert.Same(lnk, w.LinkList.Items(0).Tag)
         Using boxes As New MessageBoxes
             Assert.Null(h.Show(1).OpenLink(Nothing, "DoorsLinkType"))
             Assert.Equal("Please Use the DOORS Links Tab or DOORS Anchor Icon to Add New Links to This WorkItem...", boxes.Last)
@@ -36,7 +40,7 @@ Public Class LinkControlTests
         Dim ctl = OpenLink(h)
         Dim collapsed = ctl.Height
         Raise(ctl.PlusButton, "OnClick", EventArgs.Empty)
-        Assert.Equal({"High"}, Cells(ctl.tfsdrs_ListView1, 1).Skip(4).ToArray)
+        Assert.Equal({"High"}, Cells(ctl.tfsdrs_ListView1, 1).Skip(5).ToArray)
         Dim red = ctl.tfsdrs_lcListView.Items.Cast(Of ListViewItem).Where(Function(i) i.BackColor = Drawing.Color.Red).Select(Function(i) i.Text)
         Assert.Equal({"Object Text", "Priority"}, red.ToArray)
         Assert.True(ctl.tfsdrs_SynchBtn.Enabled)
@@ -54,13 +58,29 @@ Public Class LinkControlTests
     End Sub
 
     <Fact>
+    Public Sub Synchronize_ReadOnlyObjectSaysWhyAndKeepsTheRows()
+        Dim h As New Host
+        Dim w = h.Show(3)
+        Dim ctl = w.OpenLink(w.Document.Item.Links(1), Nothing).Controls.OfType(Of tfsDrs_LinkControl).Single
+        Raise(ctl.PlusButton, "OnClick", EventArgs.Empty)
+        Using boxes As New MessageBoxes
+            ctl.tfsdrs_SynchBtn.PerformClick()
+            Assert.Equal("Unable to synch link - No Write access to DOORS object...", boxes.Last)
+        End Using
+        CloseReports()
+        Assert.Equal("The braking system shall meet the regulation.", ctl.tfsdrs_lcListView.Items("Object Text").SubItems(1).Text)
+        Assert.Equal(Drawing.Color.Red, ctl.tfsdrs_lcListView.Items("Object Text").BackColor)
+        Assert.Equal("The braking system shall meet the regulation.", h.Store.GetWorkItem(7).Fields("Object Text").Value)
+    End Sub
+
+    <Fact>
     Public Sub RealTimeView_ListsEveryAttribute_KeepsRowsOnDoorsError()
         Dim h As New Host
         Dim ctl = OpenLink(h)
         Raise(ctl.PlusButton, "OnClick", EventArgs.Empty)
         ctl.TabControl1.SelectedTab = ctl.TabPage2
         Assert.Contains("Created By", Cells(ctl.tfsdrs_lcListView2, 0))
-        Assert.Equal(7, ctl.tfsdrs_lcListView2.Items.Count)
+        Assert.Equal(8, ctl.tfsdrs_lcListView2.Items.Count)
         ctl.TabControl1.SelectedTab = ctl.TabPage1
         Dim url = h.Url(1)
         h.Doors.Objects.RemoveAt(0)
@@ -68,7 +88,7 @@ Public Class LinkControlTests
             ctl.TabControl1.SelectedTab = ctl.TabPage2
             Assert.Equal("Unable to locate object " & url & " In the current DOORS Database...", boxes.Last)
         End Using
-        Assert.Equal(7, ctl.tfsdrs_lcListView2.Items.Count)
+        Assert.Equal(8, ctl.tfsdrs_lcListView2.Items.Count)
     End Sub
 
     <Fact>

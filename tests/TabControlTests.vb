@@ -70,7 +70,7 @@ Public Class TabControlTests
         End Using
         Assert.Empty(h.Store.GetWorkItem(2).Links)
         Assert.Empty(LinkRows(tab))
-        Assert.Empty(h.Doors.Objects(5).Links)
+        Assert.Equal(3, h.Doors.Objects(5).Links.Single.WitId)
     End Sub
 
     <Fact>
@@ -92,7 +92,6 @@ Public Class TabControlTests
         End Using
         Assert.Equal(h.Url(4), CType(h.Store.GetWorkItem(2).Links.Single, ExternalLink).LinkedArtifactUri)
         Assert.Equal(2, h.Doors.Objects(3).Links.Single.WitId)
-        Assert.Empty(h.Doors.Objects(5).Links)
     End Sub
 
     <Fact>

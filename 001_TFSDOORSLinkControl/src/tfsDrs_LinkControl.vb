@@ -525,7 +525,11 @@ Public Class tfsDrs_LinkControl
         ok = _drsLink.SynchLink(_docService, _tfs, msg, ndx)
 
         'Synch the current data...
-        compareStatic2CurrentData(True)
+        If ok Then
+            compareStatic2CurrentData(True)
+        Else
+            myMsgBox(msg)
+        End If
 
     End Sub
 

@@ -27,11 +27,12 @@ Namespace DoorsStandIn
             Return Attributes.FirstOrDefault(Function(kv) kv.Key = name).Value
         End Function
 
-        ''' <summary>The object as the DXL library reports it: every attribute, or the imported ones.</summary>
+        ''' <summary>The object as the DXL library reports it: its URL as the attribute URL, then every attribute or the imported ones.</summary>
         Public Function ToXml(ByVal allAttributes As Boolean) As XElement
             Dim x As New XElement("Object", New XAttribute("URL", Url), New XAttribute("LinkType", "DoorsLinkType"),
                                   New XAttribute("CanWrite", CanWrite.ToString), New XAttribute("IsDeleted", IsDeleted.ToString),
                                   New XAttribute("Errors", ""))
+            x.Add(New XElement("Attribute", New XAttribute("Name", "URL"), New XAttribute("Value", Url)))
             For Each kv In Attributes
                 If allAttributes OrElse State.StaticList.Contains(kv.Key) Then
                     x.Add(New XElement("Attribute", New XAttribute("Name", kv.Key), New XAttribute("Value", kv.Value)))

@@ -1,6 +1,6 @@
 ' Stand-in for the work item form of Visual Studio's Team Explorer: shows a work item document's
 ' fields, hosts the registered work item controls, lists the links and opens a link in the dialog
-' control registered for its link type.
+' control registered for its link type; the dialog's OK takes the control's updated link.
 Imports System.Windows.Forms
 Imports Microsoft.TeamFoundation.Client
 Imports Microsoft.TeamFoundation.WorkItemTracking.Client
@@ -136,9 +136,30 @@ Namespace VisualStudioStandIn
                 Return Nothing
             End If
             dlg.Text = CType(ctl, IDialogControl).GetDisplayName(typeName)
+            Dim buttons As New FlowLayoutPanel With {.AutoSize = True, .Top = ctl.Bottom}
+            AddHandler ctl.SizeChanged, Sub() buttons.Top = ctl.Bottom
+            Dim ok As New Button With {.Text = "OK"}
+            Dim cancel As New Button With {.Text = "Cancel"}
+            AddHandler ok.Click, Sub() CloseLinkDialog(dlg, lnk, CType(ctl, IDialogControl).GetUpdatedLink)
+            AddHandler cancel.Click, Sub() dlg.Close()
+            buttons.Controls.AddRange({ok, cancel})
+            dlg.Controls.Add(buttons)
+            dlg.AcceptButton = ok
+            dlg.CancelButton = cancel
             dlg.Show(Me)
             Return dlg
         End Function
+
+        ''' <summary>OK on the link dialog: the dialog control's updated link takes the opened one's place.</summary>
+        Private Sub CloseLinkDialog(ByVal dlg As Form, ByVal opened As Link, ByVal updated As Link)
+            If updated IsNot Nothing AndAlso updated IsNot opened Then
+                Dim i As Integer = WorkItem.Links.IndexOf(opened)
+                WorkItem.Links.RemoveAt(i)
+                WorkItem.Links.Insert(i, updated)
+            End If
+            dlg.Close()
+            Display()
+        End Sub
 
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
             _open.Remove(Me)
