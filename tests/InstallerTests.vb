@@ -43,11 +43,13 @@ Public Class InstallerTests
         File.WriteAllText(product & "TFS_DOORS_startup_ncrpt91.inc", "startup 91")
         File.WriteAllText(product & "TFS_DOORS_startup_ncrpt.inc", "startup")
         File.WriteAllText(product & "TFS_PopUPs.inc", "popups")
+        ' The parts' registration files, as the setup lays them down in the all users' profile.
+        Dim shipped = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registration")
         Directory.CreateDirectory(Path.GetDirectoryName(_addIn))
-        File.WriteAllText(_addIn, "<Extensibility xmlns=""http://schemas.microsoft.com/AutomationExtensibility""><Addin><Assembly>TFS_DOORS_addin2.dll</Assembly></Addin></Extensibility>")
+        File.Copy(Path.Combine(shipped, "TFS_DOORS_Addin2.AddIn"), _addIn)
         For Each c In {"WitTabControl", "WitHeaderControl"}
             Directory.CreateDirectory(Path.GetDirectoryName(Wicc(c)))
-            File.WriteAllText(Wicc(c), "<CustomControl><Assembly>TFS_DOORS_" & c & ".dll</Assembly><FullClassName>TFS_DOORS_" & c & ".tfsdrs_" & c & "</FullClassName></CustomControl>")
+            File.Copy(Path.Combine(shipped, "tfsdrs_" & c & ".wicc"), Wicc(c))
         Next
     End Sub
 
@@ -138,10 +140,11 @@ Public Class InstallerTests
     End Sub
 
     <Fact>
-    Public Sub GetLastDoorsKey_GivesTheHighestVersion()
+    Public Sub GetLastDoorsKey_GivesTheHighestVersionBesideTheProductKey()
         For Each v In {"8.3", "10.0", "9.1"}
             AddDoors(v, "", "InstallationDirectory")
         Next
+        Registry.SetValue(DoorsKey & "DOORS_TFS", "Doors Version", "9.1")
         Assert.Equal(DoorsKey & "10.0", New drsTfsCustomActionClass().getLastDoorsKey)
     End Sub
 End Class

@@ -150,7 +150,7 @@ Public Class TabControlTests
     End Sub
 
     <Fact>
-    Public Sub DeleteSeveralLinks_ReportsAndCanBeCancelledAfterTheCurrentLink()
+    Public Sub DeleteSeveralLinks_ReportsEachOutcomeAndCanBeCancelledAfterTheCurrentLink()
         Dim h As New Host
         Dim tab = TabOf(h.Show(1))
         tab.tfsdrs_LinkListView.Items(0).Selected = True
@@ -164,6 +164,18 @@ Public Class TabControlTests
         Assert.Equal(1, h.Store.GetWorkItem(1).Links.Count)
         Assert.Equal(2, h.Store.GetWorkItem(1).Rev)
         Assert.Empty(LinkRows(tab))
+
+        tab = TabOf(h.Show(3))
+        tab.tfsdrs_LinkListView.Items(0).Selected = True
+        tab.tfsdrs_LinkListView.Items(1).Selected = True
+        Using boxes As New MessageBoxes("OK")
+            tab.tfsdrs_deleteLnkBtn.PerformClick()
+        End Using
+        Dim report = ReportText()
+        CloseReports()
+        Assert.Contains("Link Deleted: ID: BR-3", report)
+        Assert.Contains("Unable to Delete Link: ID: BR-6", report)
+        Assert.Equal(3, h.Doors.Objects(5).Links.Single.WitId)
 
         h = New Host
         tab = TabOf(h.Show(1))

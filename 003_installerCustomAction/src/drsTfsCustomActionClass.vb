@@ -118,8 +118,9 @@ Imports System.Security.Permissions
         doorsKey = regMan.OpenSubKey("Software\Telelogic\DOORS", True)
         doorsSubKeys = doorsKey.GetSubKeyNames
         For Each aKey In doorsSubKeys
-            ' Each subkey name is converted to Double, so a non-numeric name throws. The highest
-            ' number wins, e.g. "8.3" and "9.1" give "9.1".
+            ' Names that are not version numbers, such as the product's own DOORS_TFS, are passed
+            ' over. The highest number wins, e.g. "8.3" and "9.1" give "9.1".
+            If Not IsNumeric(aKey) Then Continue For
             tmpVer = aKey
             If tmpVer > maxVer Then
                 lastKeyStr = aKey

@@ -281,7 +281,7 @@ Partial Public Class tfsdrs_WitTabControl
                         Catch ex As Exception
                             deleteStatus = "Problem Deleting Link: " & msg & " " & ex.Message
                         End Try
-                        report.append(msg)
+                        report.append(deleteStatus)
                     End If
                     ' Lets pending UI messages, including a Cancel click, run between deletions. A
                     ' cancel stops the loop after the current link.

@@ -36,7 +36,7 @@ Namespace VisualStudioStandIn
             Dim statusStrip As New StatusStrip
             statusStrip.Items.Add(Status)
             AddHandler dte.StatusBar.TextChanged, Sub() Status.Text = dte.StatusBar.Text
-            AddHandler dte.ToolWindows.OutputWindow.PaneChanged, Sub(p) Output.Text = p.Text.Replace(vbLf, vbCrLf)
+            AddHandler dte.ToolWindows.OutputWindow.PaneChanged, Sub(p) Output.Text = p.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             For Each c In {"ID", "Type", "Title", "Rev"}
                 ResultList.Columns.Add(c, If(c = "Title", 420, 90))
             Next
