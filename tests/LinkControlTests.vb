@@ -5,10 +5,10 @@ Imports VisualStudioStandIn
 ''' <summary>Part 001: the link dialog control of a DOORS link, opened by the work item window.</summary>
 Public Class LinkControlTests
 
-    ''' <summary>Opens work item 1's link to BR-1 in its dialog, as the link dialog does.</summary>
-    Private Shared Function OpenLink(ByVal h As Host) As tfsDrs_LinkControl
-        Dim w = h.Show(1)
-        Dim dlg = w.OpenLink(w.Document.Item.Links(0), Nothing)
+    ''' <summary>Opens a work item's link (by default work item 1's link to BR-1) in its dialog, as the link dialog does.</summary>
+    Private Shared Function OpenLink(ByVal h As Host, Optional ByVal id As Integer = 1, Optional ByVal index As Integer = 0) As tfsDrs_LinkControl
+        Dim w = h.Show(id)
+        Dim dlg = w.OpenLink(w.Document.Item.Links(index), Nothing)
         Return dlg.Controls.OfType(Of tfsDrs_LinkControl).Single
     End Function
 
@@ -60,8 +60,7 @@ Public Class LinkControlTests
     <Fact>
     Public Sub Synchronize_ReadOnlyObjectSaysWhyAndKeepsTheRows()
         Dim h As New Host
-        Dim w = h.Show(3)
-        Dim ctl = w.OpenLink(w.Document.Item.Links(1), Nothing).Controls.OfType(Of tfsDrs_LinkControl).Single
+        Dim ctl = OpenLink(h, 3, 1)
         Raise(ctl.PlusButton, "OnClick", EventArgs.Empty)
         Using boxes As New MessageBoxes
             ctl.tfsdrs_SynchBtn.PerformClick()

@@ -53,8 +53,9 @@ Namespace DoorsStandIn
 
         ''' <summary>The drop itself only selects the object that took it.</summary>
         Private Sub DropOnObject(ByVal sender As Object, ByVal e As DragEventArgs)
-            e.Effect = _state.DropOn(ObjectAt(e), CStr(e.Data.GetData(DataFormats.Text)))
-            If e.Effect = DragDropEffects.Copy Then _state.SelectObjects({ObjectAt(e)})
+            Dim target As DoorsObject = ObjectAt(e)
+            e.Effect = _state.DropOn(target, CStr(e.Data.GetData(DataFormats.Text)))
+            If e.Effect = DragDropEffects.Copy Then _state.SelectObjects({target})
         End Sub
 
         ''' <summary>One row an object: its attributes, whether it is deleted or read-only, its links.</summary>
