@@ -12,6 +12,15 @@ Public Class Host
     Public ReadOnly Service As DocumentService
     Public ReadOnly Doors As DoorsState
 
+    ''' <summary>Closes the windows still open when the test domain unloads, before Mono finalizes them.</summary>
+    Shared Sub New()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub(s, e)
+                                                             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                                                 f.Close()
+                                                             Next
+                                                         End Sub
+    End Sub
+
     Public Sub New()
         Dim data As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
         Store = WorkItemStore.Load(IO.Path.Combine(data, "tfs.xml"))
