@@ -31,6 +31,13 @@ Public Class LinkControlTests
         Using boxes As New MessageBoxes
             Assert.Null(h.Show(1).OpenLink(Nothing, "DoorsLinkType"))
             Assert.Equal("Please Use the DOORS Links Tab or DOORS Anchor Icon to Add New Links to This WorkItem...", boxes.Last)
+            ' The control in Add mode holds no link: its pictures and buttons do nothing.
+            Dim addCtl As New tfsDrs_LinkControl
+            addCtl.Initialize(w, Microsoft.TeamFoundation.WorkItemTracking.Controls.DisplayMode.Add, Nothing)
+            Raise(addCtl.NavigateButtonPicture, "OnClick", EventArgs.Empty)
+            Raise(addCtl.PlusButton, "OnClick", EventArgs.Empty)
+            Raise(addCtl.tfsdrs_SynchBtn, "OnClick", EventArgs.Empty)
+            Assert.Equal(2, boxes.Texts.Count)
         End Using
     End Sub
 

@@ -33,8 +33,7 @@ Public Class tfsDrs_LinkControl
     Public Sub Initialize(ByVal controlHost As Microsoft.TeamFoundation.WorkItemTracking.Controls.IDialogControlHost, ByVal displayMode As Microsoft.TeamFoundation.WorkItemTracking.Controls.DisplayMode, ByVal link As Microsoft.TeamFoundation.WorkItemTracking.Client.Link) Implements Microsoft.TeamFoundation.WorkItemTracking.Controls.IDialogControl.Initialize
 
         ' In Add mode nothing is stored, so lnk, _log and _drsLink stay Nothing. The same holds
-        ' when link is Nothing. Any later handler that calls log or uses _drsLink assumes the Else
-        ' branch ran.
+        ' when link is Nothing. The handlers that log or use _drsLink then do nothing.
         If displayMode = Microsoft.TeamFoundation.WorkItemTracking.Controls.DisplayMode.Add Then
             MsgBox("Please Use the DOORS Links Tab or DOORS Anchor Icon to Add New Links to This WorkItem...", MsgBoxStyle.OkOnly, "TFS DOORS")
         Else
@@ -487,12 +486,12 @@ Public Class tfsDrs_LinkControl
         End If
 
         'Should we do the synch
-        If doSynch = True Then
+        If doSynch = True And errMsg.Length = 0 Then
 
             Dim msg As String = ""
             msg = ""
 
-            'No need to check this we already did that above
+            'A DOORS error was shown above instead
             msg = "Synchronize Completed Successfully..." + vbNewLine
             tfsdrs_SynchBtn.Enabled = False
             MsgBox(msg, MsgBoxStyle.OkOnly)
@@ -595,12 +594,16 @@ Public Class tfsDrs_LinkControl
     End Sub
 
     Private Sub log(ByRef msg As String)
-        _log.log(msg)
+        If Not _log Is Nothing Then
+            _log.log(msg)
+        End If
     End Sub
 
     Private Sub tfsdrs_SynchBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tfsdrs_SynchBtn.Click
 
-        doSynchronize()
+        If Not _drsLink Is Nothing Then
+            doSynchronize()
+        End If
 
     End Sub
 
@@ -616,7 +619,9 @@ Public Class tfsDrs_LinkControl
 
     Private Sub NavigateButtonPicture_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NavigateButtonPicture.Click
 
-        _drsLink.NavigateToTarget()
+        If Not _drsLink Is Nothing Then
+            _drsLink.NavigateToTarget()
+        End If
 
     End Sub
 
