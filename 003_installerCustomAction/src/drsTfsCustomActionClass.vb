@@ -102,6 +102,7 @@ Imports System.Security.Permissions
         regMan = Microsoft.Win32.Registry.LocalMachine
         doorsKey = regMan.OpenSubKey("Software\Telelogic\DOORS", True)
         doorsSubKeys = doorsKey.GetSubKeyNames
+        doorsKey.Close()
     End Sub
 
     Public Function getLastDoorsKey() As String
@@ -117,6 +118,7 @@ Imports System.Security.Permissions
         regMan = Microsoft.Win32.Registry.LocalMachine
         doorsKey = regMan.OpenSubKey("Software\Telelogic\DOORS", True)
         doorsSubKeys = doorsKey.GetSubKeyNames
+        doorsKey.Close()
         For Each aKey In doorsSubKeys
             ' Names that are not version numbers, such as the product's own DOORS_TFS, are passed
             ' over. The highest number wins, e.g. "8.3" and "9.1" give "9.1".
@@ -135,11 +137,11 @@ Imports System.Security.Permissions
         Dim doorsInstallDir As String = ""
         Dim doorsConfigKey As String = ""
         ' Prefers InstallationDirectory and falls back to Config\Home. Returns "" if neither is
-        ' set.
-        doorsInstallDir = My.Computer.Registry.GetValue(doorsKey, "InstallationDirectory", "")
+        ' set, or the key itself is missing (GetValue then gives Nothing).
+        doorsInstallDir = If(My.Computer.Registry.GetValue(doorsKey, "InstallationDirectory", ""), "")
         If (doorsInstallDir.Length = 0) Then
             doorsConfigKey = doorsKey & "\Config"
-            doorsInstallDir = My.Computer.Registry.GetValue(doorsConfigKey, "Home", "")
+            doorsInstallDir = If(My.Computer.Registry.GetValue(doorsConfigKey, "Home", ""), "")
         End If
         If (doorsInstallDir.Length <> 0) Then
             ' Callers append "lib\..." directly, so the directory must end with a backslash.
