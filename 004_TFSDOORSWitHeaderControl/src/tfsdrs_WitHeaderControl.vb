@@ -94,14 +94,13 @@ Public Class tfsdrs_WitHeaderControl
     Public Sub InvalidateDatasource() Implements Microsoft.TeamFoundation.WorkItemTracking.Controls.IWorkItemControl.InvalidateDatasource
         Dim workItemType As String
         Try
-            workItemType = m_workItem.Type.Name
+            workItemType = m_workItem?.Type.Name
             Select Case workItemType
                 Case "DoorsProxy"
                 Case "Task"
                 Case "Requirement"
             End Select
-            ' If m_workItem is Nothing, reading Type.Name throws first, the exception is swallowed
-            ' and no manager is created.
+            ' With no work item the manager is still set up, so it holds no earlier work item.
             initialize()
         Catch ex As Exception
         End Try
