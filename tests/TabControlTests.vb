@@ -1,4 +1,5 @@
 Imports Microsoft.TeamFoundation.WorkItemTracking.Client
+Imports Microsoft.VisualStudio.TeamFoundation.WorkItemTracking
 Imports TFS_DOORS_WitTabControl
 Imports VisualStudioStandIn
 
@@ -74,6 +75,22 @@ Public Class TabControlTests
     End Sub
 
     <Fact>
+    Public Sub DropUrlDoorsCannotDescribe_MakesTheLinkWithoutDataWhenTheUserContinues()
+        Dim h As New Host
+        Dim tab = TabOf(h.Show(2))
+        ' An object that DOORS cannot find, so no data comes back for the link.
+        Dim url = h.Url(4).Replace("-O-4-", "-O-9-")
+        Using boxes As New MessageBoxes("OK")
+            DropText(tab, url)
+            Assert.Contains("Unable to Retrieve DOORS Attribute Data", boxes.Texts(0))
+            Assert.Contains("Unable to locate object", boxes.Last)
+        End Using
+        Dim lnk = CType(h.Store.GetWorkItem(2).Links.Single, ExternalLink)
+        Assert.Equal(url, lnk.LinkedArtifactUri)
+        Assert.Equal("DoorsProxy", h.Store.GetWorkItem(CInt(lnk.Comment.Split("/"c).Last)).Type.Name)
+    End Sub
+
+    <Fact>
     Public Sub DragHeaderLabelOntoDoorsObject_MakesTheLinksOrSaysWhyNot()
         Dim h As New Host
         Dim tab = TabOf(h.Show(2))
@@ -82,9 +99,11 @@ Public Class TabControlTests
         Using boxes As New MessageBoxes
             CallHandler(tab, "Label1_MouseMove", New DropOnDoors(h.Doors.Objects(5)), move)
             Assert.Equal("Unable to create link - No Write access to DOORS object...", boxes.Last)
+            CallHandler(tab, "Label1_MouseEnter", tab.tfsWitTab_Lbl1, EventArgs.Empty)
             CallHandler(tab, "Label1_MouseMove", New DropOnDoors(h.Doors.Objects(4)), move)
             Assert.Equal("Unable to create link - DOORS Object is Soft Deleted...", boxes.Last)
             Assert.Empty(h.Store.GetWorkItem(2).Links)
+            CallHandler(tab, "Label1_MouseEnter", tab.tfsWitTab_Lbl1, EventArgs.Empty)
             CallHandler(tab, "Label1_MouseMove", drop, move)
             Assert.Equal("vstfs:///WorkItemTracking/WorkItem/2", drop.Dragged)
             Assert.Contains("TFS Link Created Successfully....", boxes.Last)
@@ -97,6 +116,10 @@ Public Class TabControlTests
     <Fact>
     Public Sub Synchronize_UpdatesProxiesAndDoorsAndReports()
         Dim h As New Host
+        ' BR-2's proxy holds no Object Text: TFS gives an empty field the value Nothing.
+        Dim empty = h.Store.GetWorkItem(5)
+        empty.Fields("Object Text").Value = Nothing
+        empty.Save()
         Dim tab = TabOf(h.Show(1))
         Using boxes As New MessageBoxes("OK")
             tab.tfsdrs_SynchBtn.PerformClick()
@@ -110,6 +133,7 @@ Public Class TabControlTests
         Dim proxy = h.Store.GetWorkItem(4)
         Assert.Equal("The vehicle shall stop within 40 m from 100 km/h.", proxy.Fields("Object Text").Value)
         Assert.NotEqual("", proxy.Fields("Last Synchronized On").Value)
+        Assert.Equal("The brake pedal force shall not exceed 500 N.", h.Store.GetWorkItem(5).Fields("Object Text").Value)
         Assert.Equal("Stopping distance", h.Doors.Objects(1).Links.Single.WitTitle)
     End Sub
 
@@ -147,6 +171,26 @@ Public Class TabControlTests
         Dim proxy = h.Store.GetWorkItem(4)
         Assert.Equal("Deleted", proxy.State)
         Assert.Equal("Braking\Doors\Deleted", proxy.AreaPath)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteLinkNotFoundAmongTheDoorsLinks_SaysSoAndKeepsTheProxy()
+        Dim h As New Host
+        ' Without DoorsLinkType the dropped link falls back to "Workitem Hyperlink", which the tab lists but cannot find to remove.
+        h.Store.RegisteredLinkTypes.Remove("DoorsLinkType")
+        Dim tab = TabOf(h.Show(2))
+        Using boxes As New MessageBoxes("OK")
+            DropText(tab, h.Url(4))
+        End Using
+        Dim lnk = h.Store.GetWorkItem(2).Links.Single
+        Assert.Equal("Workitem Hyperlink", lnk.ArtifactLinkType.Name)
+        tab.tfsdrs_LinkListView.Items(0).Selected = True
+        Using boxes As New MessageBoxes("OK")
+            tab.tfsdrs_deleteLnkBtn.PerformClick()
+            Assert.Contains("out of range", boxes.Last)
+        End Using
+        Assert.Single(h.Store.GetWorkItem(2).Links)
+        Assert.NotEqual("Deleted", h.Store.GetWorkItem(CInt(lnk.Comment.Split("/"c).Last)).State)
     End Sub
 
     <Fact>
@@ -197,7 +241,10 @@ Public Class TabControlTests
         Dim h As New Host
         Dim tab = TabOf(h.Show(1))
         tab.tfsdrs_LinkListView.Items(1).Selected = True
+        Dim closed As New List(Of Integer)
+        AddHandler h.Service.DocumentRemoved, Sub(s, e) closed.Add(CType(e.Document, IWorkItemDocument).Item.Id)
         tab.tfsdrs_ShowProxyBtn.PerformClick()
         Assert.Contains(WorkItemWindow.OpenWindows, Function(w) w.Document.Item.Id = 5)
+        Assert.Empty(closed)
     End Sub
 End Class

@@ -345,7 +345,7 @@ Public Class tfsdrs_Link
         End Try
 
         ' Reached only after an exception in the outer block.
-        Return proxyOk
+        Return False
     End Function
 
 
@@ -370,7 +370,7 @@ Public Class tfsdrs_Link
             End If
             index += 1
         Next lnk
-        Return index
+        Return getIndex
     End Function
 
     ' =======================================================================================
@@ -403,10 +403,11 @@ Public Class tfsdrs_Link
                     sourceWit.Links.RemoveAt(index)
                 Catch ex As Exception
                     errMsg = errMsg & ex.Message
+                    deleteWorkItemLink = False
                 End Try
 
                 Try
-                    If _proxyObj IsNot Nothing Then
+                    If deleteWorkItemLink AndAlso _proxyObj IsNot Nothing Then
                         _proxyObj.DeleteProxy(docService, sourceWit.Store.TeamFoundationServer)
                     End If
 

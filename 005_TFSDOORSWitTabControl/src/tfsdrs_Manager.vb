@@ -69,7 +69,7 @@ Public Class tfsdrs_Manager
     End Property
     '------------------------- doLog ------------------------------------------------
     Public Sub doLog(ByRef msg As String)
-        log.log(msg)
+        If Not log Is Nothing Then log.log(msg)
     End Sub
     '------------------------- doReport ------------------------------------------------
     Private Sub doReport(ByRef msg As String)
@@ -126,9 +126,10 @@ Public Class tfsdrs_Manager
         Dim nextLink As tfsdrs_Link = Nothing
         Dim drsUrl As String = ""
 
-        ' This runs outside the Try, so a document without a URL attribute throws to the caller
-        ' instead of returning False.
-        drsUrl = xml_doc.DocumentElement.Attributes.ItemOf("URL").Value.ToString
+        ' With results Ignore no DOORS XML was loaded, so the URL passed in is used. Otherwise this
+        ' runs outside the Try, so a document without a URL attribute throws to the caller instead
+        ' of returning False.
+        If results = MsgBoxResult.Ignore Then drsUrl = url Else drsUrl = xml_doc.DocumentElement.Attributes.ItemOf("URL").Value.ToString
 
         ' An existing identical link counts as success. It returns True without creating anything
         ' and leaves the reason in errMsg.
@@ -460,8 +461,9 @@ Public Class tfsdrs_Manager
                     End If
 
                     linkHdl = Nothing
-                Catch
+                Catch ex As Exception
                     saveState = False
+                    doReport("        " & ex.Message)
                 End Try
             Else
                 doReport("             not valid doors url.." & nextUrl) ' will be in errlog
@@ -626,6 +628,7 @@ End Class
 
         Public Sub New(ByRef cancelObj As Object, ByRef logClass As tfsdrs_Log)
             log = logClass
+            obj = cancelObj
             reportWin = New tfsdrs_ReportDialog(cancelObj)
             reportWin.BringToFront()
             reportWin.StartPosition = FormStartPosition.CenterParent
@@ -636,7 +639,7 @@ End Class
             If (Not reportWin Is Nothing) And (reportWin.IsDisposed = False) Then
                 reportWin.tfsdrs_ReportDialogTextBox.AppendText(vbCrLf & msg) 'report entry
             Else
-                Me.reportWin = New tfsdrs_ReportDialog(Me)
+                Me.reportWin = New tfsdrs_ReportDialog(obj)
                 reportWin.Show()
                 reportWin.BringToFront()
                 reportWin.StartPosition = FormStartPosition.CenterParent

@@ -301,6 +301,7 @@ Partial Public Class tfsdrs_WitTabControl
 
             End If
         Catch ex As Exception
+            Utils.myMsgBox(ex.Message)
         End Try
 
         ' Saves and redisplays only when at least one batch delete succeeded. The single-link path
@@ -422,13 +423,13 @@ Partial Public Class tfsdrs_WitTabControl
 
                 Try
                     ' The document is requested with this control as holder. Release drops that
-                    ' hold before the document is shown, so the control keeps no reference to it.
+                    ' hold once the document is shown, so the control keeps no reference to it.
                     proxyWit = getDocService.GetWorkItem(newWorkItem.Store.TeamFoundationServer, doorsWit.Id, Me)
                     If Not proxyWit Is Nothing Then
-                        proxyWit.Release(Me)
                         Try
                             getDocService.ShowWorkItem(proxyWit)
                         Finally
+                            proxyWit.Release(Me)
                         End Try
                     End If
                     Exit Try
@@ -510,6 +511,7 @@ Partial Public Class tfsdrs_WitTabControl
         ' Moving over the header label with the left button held starts a drag. The label's
         ' tooltip advertises it as a grab handle.
         If e.Button = MouseButtons.Left Then
+            _dragStarted = True
             _manager.startDragDropOperation(sender)
         End If
     End Sub

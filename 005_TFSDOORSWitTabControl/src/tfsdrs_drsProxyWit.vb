@@ -232,16 +232,19 @@ Public Class tfsdrs_drsProxyWit
         ' The state is saved before the area move is attempted. If the move fails, the failure is
         ' swallowed and the proxy stays deleted in its old area.
         WorkItemObj.State = "Deleted"
-        WorkItemDoc.Save()
         Try
-            WorkItemDoc.Item.AreaPath = ProjectName & areaPath
             WorkItemDoc.Save()
-        Catch ex As Exception
+            Try
+                WorkItemDoc.Item.AreaPath = ProjectName & areaPath
+                WorkItemDoc.Save()
+            Catch ex As Exception
 
+            End Try
+        Finally
+            WorkItemDoc.Release(Me)
         End Try
-
-        WorkItemDoc.Release(Me)
         isDeleted = True
+        Return isDeleted
     End Function
     Public Function setData(ByRef xml_node As Xml.XmlNode, ByRef errMsg As String) As Boolean
 
@@ -257,6 +260,7 @@ Public Class tfsdrs_drsProxyWit
         ' is caught into errMsg for that field.
         For Each fld As XmlNode In xml_node.ChildNodes
             attrs = fld.Attributes
+            errMsg = ""
             Try
                 fldName = attrs.GetNamedItem("Name").Value
                 fldValue = attrs.GetNamedItem("Value").Value
@@ -329,7 +333,7 @@ Public Class tfsdrs_drsProxyWit
 
         Try
             If (Not fld Is Nothing) Then
-                oldVal = fld.Value.ToString
+                oldVal = Convert.ToString(fld.Value)
                 ' Values are compared as strings. An equal value is left untouched, so it neither
                 ' dirties the document nor appears in the report.
                 If (Not oldVal.Equals(value)) Then
@@ -378,7 +382,7 @@ Public Class tfsdrs_drsProxyWit
             synchronizeProxy = True
         Finally
             ' The document is released even if loading or saving throws.
-            PrxyDoc.Release(Me)
+            If Not PrxyDoc Is Nothing Then PrxyDoc.Release(Me)
         End Try
 
     End Function
