@@ -136,6 +136,33 @@ Public Class AddinTests
     End Sub
 
     <Fact>
+    Public Sub MenuTfsStart_TakesTheSyncTabsOwnChoice()
+        Using ide As New Ide, boxes As New MessageBoxes("Cancel")
+            ide.SelectResults(1)
+            Dim menu = ide.Run()
+            menu.drsLnkTab_RadioAllItems.Checked = True
+            Start(menu, 0)
+            Assert.Contains("Synchronizing 1 ", boxes.Texts(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MenuStart_WithNoWorkItemSelected_SynchronizesAndLinksNothing()
+        Using ide As New Ide, boxes As New MessageBoxes
+            Dim h = ide.Host
+            Dim menu = ide.Run()
+            Start(menu, 0)
+            Assert.Contains("Synchronizing 0 ", boxes.Last)
+
+            h.Doors.SelectObjects({h.Doors.Objects(0)})
+            Start(menu, 2)
+            Assert.Contains("0 Links are About to be Created", boxes.Last)
+            Assert.Empty(DoorsLinks(h.Store.GetWorkItem(2)))
+            Assert.DoesNotContain(h.Doors.Objects(0).Links, Function(l) l.WitId = 2)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MenuCreateTasks_MakesOneTaskPerObjectLinkedToIt()
         Using ide As New Ide, boxes As New MessageBoxes("OK")
             Dim h = ide.Host
@@ -189,6 +216,45 @@ Public Class AddinTests
             Start(menu, 2)
             Assert.Contains("No current DOORS object", boxes.Last)
             Assert.Contains("Unable to get Selected DOORS object...", boxes.Last)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MenuLinking_CancelSavesTheLinksMadeAndAnEarlierObjectsErrorIsShown()
+        Using ide As New Ide, boxes As New MessageBoxes
+            Dim h = ide.Host
+            ide.SelectResults(2)
+            Dim menu = ide.Run()
+            h.Doors.SelectObjects({h.Doors.Objects(0), h.Doors.Objects(3)})
+            Dim cancel As EventHandler = Sub()
+                                             RemoveHandler h.Doors.Changed, cancel
+                                             menu.tfsdrsTab_CancelBtn.PerformClick()
+                                         End Sub
+            AddHandler h.Doors.Changed, cancel
+            Start(menu, 2)
+            Assert.Equal({h.Url(1)}, DoorsLinks(h.Store.GetWorkItem(2)).Select(Function(l) l.LinkedArtifactUri))
+            Assert.Equal(2, h.Doors.Objects(0).Links.Last.WitId)
+            Assert.Empty(h.Doors.Objects(3).Links)
+
+            ' BR-6 is read-only: DOORS refuses its side, and the object after it must not hide that.
+            h.Doors.SelectObjects({h.Doors.Objects(5), h.Doors.Objects(1)})
+            Start(menu, 2)
+            Assert.Contains("No write access to object BR-6", boxes.Last)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MenuAndLinking_WorkWhileACodeFileIsTheActiveDocument()
+        Using ide As New Ide, boxes As New MessageBoxes
+            Dim h = ide.Host
+            ide.Dte.Documents.Open("Program.vb")
+            Dim menu = ide.Run()
+            Assert.Empty(boxes.Texts)
+            ide.SelectResults(2)
+            h.Doors.SelectObjects({h.Doors.Objects(3)})
+            Start(menu, 2)
+            Assert.Contains("Created 1 New Links ...", boxes.Last)
+            Assert.Equal({h.Url(4)}, DoorsLinks(h.Store.GetWorkItem(2)).Select(Function(l) l.LinkedArtifactUri))
         End Using
     End Sub
 
@@ -259,6 +325,9 @@ Public Class AddinTests
             Assert.EndsWith("Syncrhonize Completed...", report)
             Assert.Equal("The vehicle shall stop within 40 m from 100 km/h.", h.Store.GetWorkItem(4).Fields("Object Text").Value)
             Assert.NotEqual("", h.Store.GetWorkItem(6).Fields("Last Synchronized On").Value)
+            frm.tfsdrs_WitListView.Items(0).Selected = True
+            frm.tfsdrs_WitListView.Items(1).Selected = True
+            Assert.True(frm.tfsdrs_WitListView.Items(0).Selected, "several rows can be selected again")
         End Using
     End Sub
 
@@ -281,6 +350,9 @@ Public Class AddinTests
             Assert.Equal("BR-4", ProxyOf(h, l).Fields("Object Id").Value)
             Assert.Equal(2, h.Doors.Objects(3).Links.Single.WitId)
             Assert.Equal({"2", "1"}, {Rows(list)(1)(1), Rows(list)(1)(3)})
+            list.Items(0).Selected = True
+            list.Items(2).Selected = True
+            Assert.True(list.Items(0).Selected, "several rows can be selected again")
         End Using
     End Sub
 
@@ -314,8 +386,11 @@ Public Class AddinTests
             Assert.Equal("created..8", boxes.Last)
             Assert.Equal({"DoorsProxy", "Braking"}, {h.Store.GetWorkItem(7).Type.Name, h.Store.GetWorkItem(7).Project.Name})
 
+            Dim closed As New List(Of Integer)
+            AddHandler h.Service.DocumentRemoved, Sub(s, e) closed.Add(CType(e.Document, IWorkItemDocument).Item.Id)
             ide.Connect.doorsNavigate(5)
             Assert.Contains(WorkItemWindow.OpenWindows, Function(w) w.Document.Item.Id = 5)
+            Assert.DoesNotContain(5, closed)
 
             Dim frm = ide.ShowInterface(ide.Run())
             frm.tfsdrs_WitListView.Items(1).Selected = True

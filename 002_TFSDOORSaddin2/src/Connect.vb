@@ -116,10 +116,10 @@ Public Class Connect
 
             ' A new work item gets its server Id only on Save, so the Id is read afterwards.
             iwiDoc.Save()
-            iwiDoc.Release(Me)
 
             ' For Id 57 the message reads "created..57".
             sStatusString = "created.." + iwiDoc.Item.Id.ToString
+            iwiDoc.Release(Me)
 
 
         Catch ex As Exception
@@ -150,10 +150,10 @@ Public Class Connect
             iwtDoc = docService.GetWorkItem(getTeamServer, id, Me)
 
             If Not iwtDoc Is Nothing Then
-                iwtDoc.Release(Me)
                 Try
                     docService.ShowWorkItem(iwtDoc)
                 Finally
+                    iwtDoc.Release(Me)
                 End Try
             End If
         Catch ex As Exception

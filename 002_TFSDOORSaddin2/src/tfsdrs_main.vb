@@ -157,7 +157,9 @@ Private _menuFrm As tfsdrs_MenuForm
             ' Every FindDocument, GetWorkItem and CreateWorkItem call passes Me as the holder, and
             ' each is paired with Release(Me) in a Finally block so the document service is not
             ' left holding the document for this object after the call.
-            activeDoc.Release(Me)
+            If activeDoc IsNot Nothing Then
+                activeDoc.Release(Me)
+            End If
         End Try
 
         Return activeDoc
@@ -165,8 +167,8 @@ Private _menuFrm As tfsdrs_MenuForm
 
 
     ''' <summary>
-    ''' Uses the server of the active document, so the active Visual Studio document must be a TFS
-    ''' work item document.
+    ''' Uses the server of the active document; Nothing when the active Visual Studio document is not
+    ''' a TFS work item document or the document service is not running.
     ''' </summary>
     Public Function getTeamServer() As TeamFoundationServer
         Dim tfServer As TeamFoundationServer = Nothing
@@ -177,11 +179,18 @@ Private _menuFrm As tfsdrs_MenuForm
 
         documentService = Me.getDocService
         documentName = Me.applicationObject.ActiveDocument.FullName
+        If documentService Is Nothing Then
+            Return tfServer
+        End If
         Try
             workItem = documentService.FindDocument(documentName, Me)
-            tfServer = workItem.TeamFoundationServer
+            If workItem IsNot Nothing Then
+                tfServer = workItem.TeamFoundationServer
+            End If
         Finally
-            workItem.Release(Me)
+            If workItem IsNot Nothing Then
+                workItem.Release(Me)
+            End If
         End Try
 
         Return tfServer
@@ -389,7 +398,7 @@ Private _menuFrm As tfsdrs_MenuForm
         Catch ex As Exception
         End Try
         Try
-            RemoveHandler doc.SelectionChanged, AddressOf selectionChanged
+            RemoveHandler CType(doc, IResultsDocument).SelectionChanged, AddressOf selectionChanged
         Catch ex As Exception
         End Try
 
@@ -505,6 +514,7 @@ Private _menuFrm As tfsdrs_MenuForm
         ' refreshTFSDRS_Form returns False when the active document has no work items. The form is
         ' then hidden and dropped, so the next call builds a new one.
         If True = Me.refreshTFSDRS_Form Then
+            initOK = True
         Else
             Me._cform.Hide()
             Me._cform = Nothing
@@ -723,7 +733,8 @@ Private _menuFrm As tfsdrs_MenuForm
                                           suppressionOn, _
                                           errMsg)
 
-            Catch
+            Catch e As Exception
+                errMsg = e.Message
             End Try
             Me._EditOperation = False
             Me._cform.ProgressStep()
@@ -739,13 +750,13 @@ Private _menuFrm As tfsdrs_MenuForm
             End If
             Me._cform.ProgressStep()
             link = Nothing
+            ' Before release, the caller's ByRef item is replaced with the document's item, so the
+            ' caller sees the saved revision.
+            tempWit = workItemDocument.Item
         Finally
             workItemDocument.Release(Me)
         End Try
 
-        ' After release, the caller's ByRef item is replaced with the document's item, so the
-        ' caller sees the saved revision.
-        tempWit = workItemDocument.Item
         Me._cform.ProgressStep()
         Me._cform.ProgressClose()
 
@@ -873,7 +884,8 @@ Private _menuFrm As tfsdrs_MenuForm
 
         createMsg = Utils.centerMsg(itemCount.ToString & " Links are About to be Created between TFS and DOORS", " ", "Do You Wish To Continue?")
         answer = MsgBox(createMsg, MsgBoxStyle.OkCancel, "TFS DRS")
-        If answer = MsgBoxResult.Cancel Then
+        ' With no work item to link (none selected), there is nothing to do after the prompt.
+        If answer = MsgBoxResult.Cancel Or itemCount <= 0 Then
             errMsg = answer.ToString
             Return False
         End If
@@ -902,7 +914,7 @@ Private _menuFrm As tfsdrs_MenuForm
                         ' Every selected node must carry an Errors attribute, or reading Value
                         ' throws and the rest of this work item is skipped.
                         msg = xmlObjNode.Attributes("Errors").Value
-                        If InStr(msg, "Unable To Locate Config Module", CompareMethod.Text) = 0 Then
+                        If InStr(msg, "Unable To Locate Config Module", CompareMethod.Text) > 0 Then
                             warnings = warnings & vbCrLf & "Warning: Unable To Locate DOORS Configuration Module for Object: "
                             warnings = warnings & vbCrLf & doorsUrls
                             errMsg = ""
@@ -930,6 +942,7 @@ Private _menuFrm As tfsdrs_MenuForm
                                                               True, _
                                                               errMsg)
                             Catch ex As Exception
+                                linkCreated = False
                                 Me.doLog(ex.Message)
                             End Try
 
@@ -959,7 +972,7 @@ Private _menuFrm As tfsdrs_MenuForm
 
                     Next
                     If Me._cancelPressed Then
-                        Exit For
+                        Exit Try
                     End If
                 Catch e As Exception
                     Me.doLog(e.Message)
@@ -983,6 +996,9 @@ Private _menuFrm As tfsdrs_MenuForm
         If linkCount > 0 Then
             msg2 = "Created " + linkCount.ToString + " New Links ..."
 
+        End If
+        If warnings.Length > 0 Then
+            valueCollection.Add(warnings)
         End If
         If valueCollection.Count > 0 Then
             For Each createMsg In valueCollection
@@ -1258,6 +1274,7 @@ Private _menuFrm As tfsdrs_MenuForm
         For Each witLink In wit.Links
             Report.ProgressStep()
             reportStatus = ""
+            linkStatus = 0
             link = New tfsdrs_Link
             link.initialize(wit, witLink, Me.doorsClass)
             targetUrl = link.getTargetUrl()

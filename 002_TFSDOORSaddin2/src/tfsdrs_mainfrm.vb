@@ -260,7 +260,7 @@ Public Class tfsdrs_mainFrm
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "TFS DOORS")
         End Try
 
 
@@ -359,6 +359,7 @@ Public Class tfsdrs_mainFrm
         End If
 
         tfsdrs_SelectAll.Checked = False
+        tfsdrs_WitListView.MultiSelect = True
         val.Clear()
         val = Nothing
     End Sub
@@ -441,13 +442,15 @@ Public Class tfsdrs_mainFrm
         Dim msg As String = ""
 
         Dim errMsg As String = ""
+        ' No DragLeave follows a drop, so the drop ends what DragEnter started.
+        _dragEnter = False
+        tfsdrs_WitListView.MultiSelect = True
         If _dragStart Then
             Return
         End If
 
         ' The target is the selected row, which DragOver keeps under the cursor.
         wit = getSelectedListViewObject(tfsdrs_WitListView)
-        _dragEnter = False
 
         If wit IsNot Nothing Then
 
@@ -479,7 +482,7 @@ Public Class tfsdrs_mainFrm
 
     ''' <summary>
     ''' With single selection, the row picked by DragOver replaces the previous selection instead of
-    ''' adding to it. DragLeave restores MultiSelect.
+    ''' adding to it. DragLeave or DragDrop restores MultiSelect.
     ''' </summary>
     Private Sub tfsdrs_WitListView_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles tfsdrs_WitListView.DragEnter
         'DOORS: Clear any preivously opened items if this changes.

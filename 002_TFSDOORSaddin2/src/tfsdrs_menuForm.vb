@@ -222,17 +222,18 @@ Public Class tfsdrs_MenuForm
             Next
         End If
         prompText = Utils.centerMsg("Synchronizing " & idList.Count.ToString & " Do You Wish To Continue?", "", "", "", "")
-        ' Choosing Cancel leaves before the progress bar is shown.
+        ' Choosing Cancel, or having no work item to synchronize, leaves before the progress bar is
+        ' shown.
         resultsChk = MsgBox(prompText, MsgBoxStyle.OkCancel, Title:="TFS DOORS")
-        If resultsChk = MsgBoxResult.Cancel Then
+        If resultsChk = MsgBoxResult.Cancel Or idList.Count = 0 Then
             ' The work item lookup below is keyed by the Id as text, so every id in idList must be
             ' present in the current results. A missing key makes the Collection index throw, and
             ' a duplicate Id would throw in the Add above.
             Exit Sub
         End If
-        ' The bar starts at Value 1 with one unit per work item. PerformStep never moves Value
+        ' The bar starts at Value 0 with one unit per work item. PerformStep never moves Value
         ' past Maximum.
-        Me.ProgressInit("", 1, idList.Count, 1)
+        Me.ProgressInit("", 0, idList.Count, 1)
         For Each workItemID In idList
             Me.ProgressStep()
             h = workItemColl(workItemID.ToString)
@@ -262,17 +263,17 @@ Public Class tfsdrs_MenuForm
         Dim h As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItem = Nothing
         activeDoc = Nothing
         idList = New Microsoft.VisualBasic.Collection
-        ' _ItemSelection is written by the item radio handlers of all three tabs, so the item
-        ' radio checked last on any tab decides what is synchronized here.
-        targetItems = Me._ItemSelection
+        ' The item radio checked on this tab decides what is synchronized here.
+        targetItems = Me.getCheckedNum(Me.tfsTab_SynchOptions)
         If TypeOf (Me._ActiveDocument) Is IResultsDocument Then
             activeDoc = Me._ActiveDocument
             Select Case targetItems
                 Case 1
-                    ' Current takes only the first selected id. An empty selection makes index 0
-                    ' out of range, and it throws.
-                    sn = activeDoc.SelectedItemIds(0)
-                    idList.Add(sn)
+                    ' Current takes only the first selected id, and none when nothing is selected.
+                    If activeDoc.SelectedItemIds.Length > 0 Then
+                        sn = activeDoc.SelectedItemIds(0)
+                        idList.Add(sn)
+                    End If
                 Case 2
                     For Each sn In activeDoc.SelectedItemIds
                         idList.Add(sn)
@@ -337,8 +338,10 @@ Public Class tfsdrs_MenuForm
             activeDoc = Me._ActiveDocument
             Select Case startItemDirection
                 Case 1
-                    sn = activeDoc.SelectedItemIds(0)
-                    idList.Add(sn)
+                    If activeDoc.SelectedItemIds.Length > 0 Then
+                        sn = activeDoc.SelectedItemIds(0)
+                        idList.Add(sn)
+                    End If
                 Case 2
                     For Each sn In activeDoc.SelectedItemIds
                         idList.Add(sn)
@@ -373,7 +376,7 @@ Public Class tfsdrs_MenuForm
 
     '-- FUNCTIONS TO CREATE NEW TASK
     Private Sub initCreateTasksTab()
-        Me.infoMessageHandler("2")
+        Me.infoMessageHandler("1")
         Me.tfsdrsTab_StartBtn.Enabled = True
         Me.tfsdrsTab_CancelBtn.Enabled = False
     End Sub
