@@ -252,28 +252,30 @@ Public Class tfsdrs_drsProxyWit
         Dim fldValue As String = ""
         Dim attrs As XmlAttributeCollection
         Dim id As Integer = -1
+        Dim fldErr As String = ""
 
         Dim isChanged As Boolean = False
         isChanged = False
 
         ' Each child node needs Name and Value attributes. A missing one throws, and the message
-        ' is caught into errMsg for that field.
+        ' is caught into fldErr for that field; errMsg keeps the last field's error.
         For Each fld As XmlNode In xml_node.ChildNodes
             attrs = fld.Attributes
-            errMsg = ""
+            fldErr = ""
             Try
                 fldName = attrs.GetNamedItem("Name").Value
                 fldValue = attrs.GetNamedItem("Value").Value
                 ' The result is True if at least one field actually changed value.
-                If (SetFieldAsString(fldName, fldValue, errMsg)) Then
+                If (SetFieldAsString(fldName, fldValue, fldErr)) Then
                     isChanged = True
 
                 End If
             Catch ex As Exception
-                errMsg = ex.Message
+                fldErr = ex.Message
             End Try
-            If (errMsg.Length > 0) Then
-                Me.doReport("     ......Field: " + fldName + "   " + errMsg)
+            If (fldErr.Length > 0) Then
+                errMsg = fldErr
+                Me.doReport("     ......Field: " + fldName + "   " + fldErr)
             End If
 
         Next
