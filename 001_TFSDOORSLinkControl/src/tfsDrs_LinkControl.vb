@@ -93,7 +93,7 @@ Public Class tfsDrs_LinkControl
     Public Function GetDisplayName(ByVal linkTypeName As String) As String Implements Microsoft.TeamFoundation.WorkItemTracking.Controls.IDialogControl.GetDisplayName
 
         ' The same name is returned for every linkTypeName.
-        Dim displayName As String = "DoorsLinkType"
+        Dim displayName As String = Utils.DRS_LINK_TYPE
 
         Return displayName
 
@@ -340,7 +340,7 @@ Public Class tfsDrs_LinkControl
         hkey = getLinkURL(lnk)
 
         If hkey.Length > 0 Then
-            xmlStr = DoorsClass.getRequirementInfo(hkey, 2, lmsg)
+            xmlStr = DoorsClass.getRequirementInfo(hkey, DoorsTypeLibrary.I_TYPE.Requirement, lmsg)
             xmlDoc = New XmlDocument
             xmlDoc.XmlResolver = Nothing
             xmlDoc.LoadXml(xmlStr)
@@ -416,7 +416,7 @@ Public Class tfsDrs_LinkControl
         linkURL = getLinkURL(lnk)
         If linkURL.Length > 0 Then
             drs = _drs
-            val = drs.getRequirementInfo(linkURL, 2, errMsg)
+            val = drs.getRequirementInfo(linkURL, DoorsTypeLibrary.I_TYPE.Requirement, errMsg)
 
             If errMsg.Length = 0 Then
 

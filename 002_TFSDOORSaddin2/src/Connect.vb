@@ -112,7 +112,7 @@ Public Class Connect
 
         Try
             ' The project must define a work item type named DoorsProxy.
-            Dim iwiDoc = getDocService.CreateWorkItem(getTeamServer, sProjectName, "DoorsProxy", Me)
+            Dim iwiDoc = getDocService.CreateWorkItem(getTeamServer, sProjectName, Utils.DRS_PROXY_TYPE, Me)
 
             ' A new work item gets its server Id only on Save, so the Id is read afterwards.
             iwiDoc.Save()

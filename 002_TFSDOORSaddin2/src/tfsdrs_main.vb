@@ -1288,13 +1288,13 @@ Private _menuFrm As tfsdrs_MenuForm
 
                     ' Only links of type DoorsLinkType are synchronized. Other links with a DOORS
                     ' URL go straight to the status check.
-                    If witLink.ArtifactLinkType.Name.Equals("DoorsLinkType") Then
+                    If witLink.ArtifactLinkType.Name.Equals(Utils.DRS_LINK_TYPE) Then
 
                         synchronized = link.SynchLink(docSvc, tsServer, reportStatus, linkStatus)
                     End If
-                    ' A status of 1 skips writing the link back to DOORS. The first link that is
+                    ' A status of TFS_SKIP skips writing the link back to DOORS. The first link that is
                     ' written starts the series, and later links are sent as DuringSeries.
-                    If linkStatus <> 1 Then
+                    If linkStatus <> Utils.TFS_SKIP Then
 
                         If reportStatus.Length > 0 Then
                             Me.doLog(reportStatus)

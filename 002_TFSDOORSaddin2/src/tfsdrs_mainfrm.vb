@@ -116,7 +116,7 @@ Public Class tfsdrs_mainFrm
 
     Public Sub AddWitToForm(ByRef wit As WorkItem)
         ' DoorsProxy work items are never listed.
-        If wit.Type.Name.Equals("DoorsProxy") Then
+        If wit.Type.Name.Equals(Utils.DRS_PROXY_TYPE) Then
             Return
         End If
 

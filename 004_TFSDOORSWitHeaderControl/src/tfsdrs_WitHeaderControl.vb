@@ -96,7 +96,7 @@ Public Class tfsdrs_WitHeaderControl
         Try
             workItemType = m_workItem?.Type.Name
             Select Case workItemType
-                Case "DoorsProxy"
+                Case Utils.DRS_PROXY_TYPE
                 Case "Task"
                 Case "Requirement"
             End Select

@@ -70,7 +70,7 @@ Public Class tfsdrs_Link
         getTitle = ""
 
         ' Only DoorsLinkType links read proxy fields. Other link types show their URL.
-        If Link.ArtifactLinkType.Name = "DoorsLinkType" Then
+        If Link.ArtifactLinkType.Name = Utils.DRS_LINK_TYPE Then
             getTitle = "ID: " & getField("Object Id") & "  Module: " & getField("Module")
         Else
             getTitle = Utils.getLinkURL(Link)
@@ -90,7 +90,7 @@ Public Class tfsdrs_Link
     ''' </summary>
     Public Function getDescription() As String
         getDescription = ""
-        If Link.ArtifactLinkType.Name.Equals("DoorsLinkType") Then
+        If Link.ArtifactLinkType.Name.Equals(Utils.DRS_LINK_TYPE) Then
             getDescription = getField("Object Text")
         Else
             getDescription = Utils.getLinkURL(Link)
@@ -222,7 +222,7 @@ Public Class tfsdrs_Link
         ' Ignore means only a URL is known. Otherwise the XML root must carry URL and LinkType
         ' attributes.
         If results = MsgBoxResult.Ignore Then
-            linkName = "DoorsLinkType"
+            linkName = Utils.DRS_LINK_TYPE
             sUrl = drsUrl
         Else
             Dim attribs As XmlAttributeCollection
@@ -239,7 +239,7 @@ Public Class tfsdrs_Link
         End Try
         If lnkType Is Nothing Then
             Try
-                lnkType = wit.Store.RegisteredLinkTypes.Item("DoorsLinkType")
+                lnkType = wit.Store.RegisteredLinkTypes.Item(Utils.DRS_LINK_TYPE)
             Catch
             End Try
             If lnkType Is Nothing Then
@@ -360,7 +360,7 @@ Public Class tfsdrs_Link
         Dim targetUrlString As String = getTargetUrl()
         'now find the link in sourceWit.links to Delete
         For Each lnk In Me.sourceWit.Links
-            If lnk.ArtifactLinkType.Name.Equals("DoorsLinkType") Then
+            If lnk.ArtifactLinkType.Name.Equals(Utils.DRS_LINK_TYPE) Then
                 ' Assumes every DoorsLinkType link is an ExternalLink.
                 dlnk = lnk
                 If dlnk.LinkedArtifactUri.Equals(targetUrlString) Then
@@ -457,7 +457,7 @@ Public Class tfsdrs_Link
             ' deletion even when it is also read-only.
             If bIsDeleted Then
                 errMsg = "Unable to synch link - DOORS object is Soft Deleted..."
-                errCode = 1
+                errCode = Utils.TFS_SKIP
                 GoTo _leave_saveLink
             End If
 
@@ -470,7 +470,7 @@ Public Class tfsdrs_Link
                 bSynched = _proxyObj.synchronizeProxy(drsXml.DocumentElement, docService, tfs, errMsg)
             Else
                 errMsg = "Unable to synch link - No Write access to DOORS object..."
-                errCode = 1
+                errCode = Utils.TFS_SKIP
             End If
 
         Catch ex2 As Exception

@@ -237,7 +237,7 @@ Public Class tfsdrs_Manager
             Try
                 If (drsUrl.Length > 0) Then
                     xml_Result = doorsClass.getRequirementInfo(drsUrl, _
-                                                2, errMsg)
+                                                DoorsTypeLibrary.I_TYPE.Requirement, errMsg)
                     xml_doc.LoadXml(xml_Result)
                 Else
 
@@ -412,7 +412,7 @@ Public Class tfsdrs_Manager
                     End If
                     linkHdl.Report = _report
                     linkHdl.Log = log
-                    If nextLink.ArtifactLinkType.Name.Equals("DoorsLinkType") Then
+                    If nextLink.ArtifactLinkType.Name.Equals(Utils.DRS_LINK_TYPE) Then
                         ' syncRc is only set for DoorsLinkType links. For any other link it keeps
                         ' the value left by the previous link, or 0 on the first one.
                         saveState = linkHdl.SynchLink(docSvc, tfs, msg, syncRc)
@@ -421,17 +421,17 @@ Public Class tfsdrs_Manager
                     ' manager, set m_cancelPressed between steps. That is why the flag is checked
                     ' again after each call.
                     Application.DoEvents()
-                    ' A return code of 4 from SynchLink is treated the same as the user pressing
-                    ' Cancel.
-                    If (syncRc = 4) Then
+                    ' A return code of TFS_CANCEL from SynchLink is treated the same as the user
+                    ' pressing Cancel.
+                    If (syncRc = Utils.TFS_CANCEL) Then
                         Me.m_cancelPressed = True
                     End If
                     If Me.m_cancelPressed Then
                         GoTo badExit
                     End If
-                    ' A return code of 1 skips the DOORS-side update for this link. Any other code
+                    ' A return code of TFS_SKIP skips the DOORS-side update for this link. Any other code
                     ' pushes the link back to DOORS.
-                    If (syncRc <> 1) Then
+                    If (syncRc <> Utils.TFS_SKIP) Then
                         If (msg.Length > 0) Then
                             doLog(msg)
                             msg = ""

@@ -120,7 +120,7 @@ Partial Public Class tfsdrs_WitTabControl
             fType = m_workItem.Type.Name
             ' Every type, listed or not, falls through to the same initialization and display.
             Select Case (fType)
-                Case "DoorsProxy"
+                Case Utils.DRS_PROXY_TYPE
                 Case "Task"
                 Case "Requirement"
             End Select

@@ -163,7 +163,7 @@ Public Class tfsdrs_drsProxyWit
         Dim relLink As RelatedLink = Nothing
         ProjectName = getProjectName(wit)
         Try
-            WorkItemDoc = docService.CreateWorkItem(tfsServer, ProjectName, "DoorsProxy", Me)
+            WorkItemDoc = docService.CreateWorkItem(tfsServer, ProjectName, Utils.DRS_PROXY_TYPE, Me)
         Catch ex As Exception
             errMsg = ex.Message
             Return False
