@@ -273,7 +273,7 @@ Public Class tfsDrs_LinkControl
         Dim vl As String = ""
         Dim key As String = ""
         Dim atr As XmlAttributeCollection
-        Dim hkey As String = ""
+        Dim linkURL As String = ""
         Dim childNode As XmlNode = Nothing
         Dim val As String = ""
         Dim xmlStr As String = ""
@@ -281,11 +281,11 @@ Public Class tfsDrs_LinkControl
         Dim lmsg As String = ""
         Dim ndx As Integer = 0
 
-        hkey = ""
-        hkey = getLinkURL(lnk)
+        linkURL = ""
+        linkURL = getLinkURL(lnk)
 
-        If hkey.Length > 0 Then
-            xmlStr = DoorsClass.getRequirementInfo(hkey, 3, lmsg)
+        If linkURL.Length > 0 Then
+            xmlStr = DoorsClass.getRequirementInfo(linkURL, 3, lmsg)
             If lmsg.Length = 0 Then
                 xmlDoc = New XmlDocument
                 ' With no resolver, the parser does not fetch external DTDs or entities named in
@@ -329,18 +329,18 @@ Public Class tfsDrs_LinkControl
         Dim vl As String = ""
         Dim key As String = ""
         Dim atr As XmlAttributeCollection
-        Dim hkey As String = ""
+        Dim linkURL As String = ""
         Dim childNode As XmlNode = Nothing
         Dim val As String = ""
         Dim xmlStr As String = ""
         Dim xmlDoc As XmlDocument = Nothing
         Dim lmsg As String = ""
 
-        hkey = ""
-        hkey = getLinkURL(lnk)
+        linkURL = ""
+        linkURL = getLinkURL(lnk)
 
-        If hkey.Length > 0 Then
-            xmlStr = DoorsClass.getRequirementInfo(hkey, DoorsTypeLibrary.I_TYPE.Requirement, lmsg)
+        If linkURL.Length > 0 Then
+            xmlStr = DoorsClass.getRequirementInfo(linkURL, DoorsTypeLibrary.I_TYPE.Requirement, lmsg)
             xmlDoc = New XmlDocument
             xmlDoc.XmlResolver = Nothing
             xmlDoc.LoadXml(xmlStr)
@@ -505,11 +505,11 @@ Public Class tfsDrs_LinkControl
         Dim ok As Boolean = False
         Dim msg As String = ""
         Dim rpt As tfsdrs_Report = Nothing
-        Dim ndx As Integer = -1
+        Dim errCode As Integer = -1
 
         ok = False
         msg = ""
-        ndx = -1
+        errCode = -1
 
         'The reportclass handles displaying errors to the users...
         rpt = New tfsdrs_Report(Me, _log)
@@ -521,7 +521,7 @@ Public Class tfsDrs_LinkControl
 
         rpt.append("    Processing Link........... ")
 
-        ok = _drsLink.SynchLink(_docService, _tfs, msg, ndx)
+        ok = _drsLink.SynchLink(_docService, _tfs, msg, errCode)
 
         'Synch the current data...
         If ok Then

@@ -526,7 +526,7 @@ Private _menuFrm As tfsdrs_MenuForm
     Public Function refreshTFSDRS_Form() As Boolean
         Dim successful As Boolean = False
         Dim kwit As WorkItem = Nothing
-        Dim listRecordData As String = ""
+        Dim docName As String = ""
         Dim docSvc As DocumentService = Nothing
         Dim activeDoc As IWorkItemTrackingDocument = Nothing
         Dim activeWorkItem As WorkItem = Nothing
@@ -544,9 +544,9 @@ Private _menuFrm As tfsdrs_MenuForm
 
         docSvc = Me.getDocService()
         If docSvc IsNot Nothing Then
-            listRecordData = Me.applicationObject.ActiveDocument.FullName.ToString
+            docName = Me.applicationObject.ActiveDocument.FullName.ToString
             Try
-                activeDoc = docSvc.FindDocument(listRecordData, Me)
+                activeDoc = docSvc.FindDocument(docName, Me)
                 If activeDoc IsNot Nothing Then
                     If TypeOf activeDoc Is IResultsDocument Then
                         resDoc = CType(activeDoc, IResultsDocument)
@@ -846,8 +846,7 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim msg2 As String = ""
         Dim configMsg As String = ""
         Dim reviewMsg As String = ""
-        Dim doorsUrls As String = ""
-        Dim docFilePath As String = ""
+        Dim doorsUrl As String = ""
         Dim link As tfsdrs_Link = Nothing
         Dim xmlObj As String = ""
         Dim msg As String = ""
@@ -909,14 +908,13 @@ Private _menuFrm As tfsdrs_MenuForm
 
                     For Each xmlObjNode In doorsSelections
                         window.ProgressStep()
-                        doorsUrls = xmlObjNode.Attributes("URL").Value
-                        docFilePath = xmlObjNode.Attributes("URL").Value
+                        doorsUrl = xmlObjNode.Attributes("URL").Value
                         ' Every selected node must carry an Errors attribute, or reading Value
                         ' throws and the rest of this work item is skipped.
                         msg = xmlObjNode.Attributes("Errors").Value
                         If InStr(msg, "Unable To Locate Config Module", CompareMethod.Text) > 0 Then
                             warnings = warnings & vbCrLf & "Warning: Unable To Locate DOORS Configuration Module for Object: "
-                            warnings = warnings & vbCrLf & doorsUrls
+                            warnings = warnings & vbCrLf & doorsUrl
                             errMsg = ""
                         End If
 
@@ -929,11 +927,11 @@ Private _menuFrm As tfsdrs_MenuForm
 
                         xml_doc.LoadXml(xmlObj)
 
-                        If Not Me.isDuplicateDrsLink(workItemDocument.Item, doorsUrls) Then
+                        If Not Me.isDuplicateDrsLink(workItemDocument.Item, doorsUrl) Then
                             Try
                                 link = New tfsdrs_Link()
                                 link.Log = Me.log
-                                linkCreated = link.createLink(doorsUrls, _
+                                linkCreated = link.createLink(doorsUrl, _
                                                               docSvc, _
                                                               workItemDocument.Item, _
                                                               tsServer, _
@@ -956,7 +954,7 @@ Private _menuFrm As tfsdrs_MenuForm
                         If linkCreated Then
 
                             linkCount = linkCount + 1
-                            Me.doorsClass.createWorkItemLink(docFilePath, workItemDocument.Item, 1, seriesSynch, errMsg)
+                            Me.doorsClass.createWorkItemLink(doorsUrl, workItemDocument.Item, 1, seriesSynch, errMsg)
 
 
                         End If
@@ -1036,8 +1034,8 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim doorsObject As String = ""
         Dim objHeading As String = ""
         Dim objText As String = ""
+        Dim objectId As String = ""
         Dim moduleName As String = ""
-        Dim objTitle As String = ""
         Dim newWit As WorkItem = Nothing
         Dim itemCount As Integer = 0
         Dim workItemDocument As IWorkItemDocument = Nothing
@@ -1045,7 +1043,7 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim tsServer As TeamFoundationServer = Me.getTeamServer
         Dim docSvc As DocumentService = Me.getDocService
         Dim linkCount As Integer = 0
-        Dim objectId As String = ""
+        Dim attrName As String = ""
         Dim attrValue As String = ""
         Dim valueCollection As New Collection
         Dim createMsg As String = ""
@@ -1087,21 +1085,21 @@ Private _menuFrm As tfsdrs_MenuForm
                 For Each xml_nextObj In xmlObjNode.ChildNodes
 
                     objAttr = xml_nextObj.Attributes
-                    objectId = objAttr("Name").Value
+                    attrName = objAttr("Name").Value
                     attrValue = objAttr("Value").Value
 
-                    If objectId.Equals("Object Id") Then
+                    If attrName.Equals("Object Id") Then
+                        objectId = attrValue
+                    End If
+
+                    If attrName.Equals("Module") Then
                         moduleName = attrValue
                     End If
 
-                    If objectId.Equals("Module") Then
-                        objTitle = attrValue
-                    End If
-
-                    If objectId.Equals("Object Heading") Then
+                    If attrName.Equals("Object Heading") Then
                         objHeading = attrValue
                     End If
-                    If objectId.Equals("Object Text") Then
+                    If attrName.Equals("Object Text") Then
                         objText = attrValue
                     End If
 
@@ -1109,7 +1107,7 @@ Private _menuFrm As tfsdrs_MenuForm
                 Next xml_nextObj
 
                 ' An object with no "Object Id" value creates no tasks.
-                If moduleName.Length > 0 Then
+                If objectId.Length > 0 Then
                     Try
 
                         valueCollection.Clear()
@@ -1129,9 +1127,9 @@ Private _menuFrm As tfsdrs_MenuForm
                                 ' the description.
                                 If objHeading.Length > 0 Then
                                     workItemDocument.Item.Title = objHeading
-                                    workItemDocument.Item.Description = " ID: " & moduleName & " " & objTitle & vbCrLf & objText
+                                    workItemDocument.Item.Description = " ID: " & objectId & " " & moduleName & vbCrLf & objText
                                 Else
-                                    workItemDocument.Item.Title = " ID: " & moduleName & " " & objTitle
+                                    workItemDocument.Item.Title = " ID: " & objectId & " " & moduleName
                                     workItemDocument.Item.Description = objText
                                 End If
 
@@ -1153,14 +1151,14 @@ Private _menuFrm As tfsdrs_MenuForm
                             Dim tempUrl As String = xmlObjNode.Attributes("URL").Value
                             Dim doorsUrls2 As String = tempUrl
                             Dim link As tfsdrs_Link = Nothing
-                            Dim xmlDoc As String
+                            Dim xmlObj As String
                             Dim xml_doc As System.Xml.XmlDocument
-                            xmlDoc = "<?xml version='1.0' encoding='ISO-8859-1'?>"
-                            xmlDoc = xmlDoc & vbCrLf & xmlObjNode.OuterXml
+                            xmlObj = "<?xml version='1.0' encoding='ISO-8859-1'?>"
+                            xmlObj = xmlObj & vbCrLf & xmlObjNode.OuterXml
 
                             xml_doc = New System.Xml.XmlDocument
                             xml_doc.XmlResolver = Nothing
-                            xml_doc.LoadXml(xmlDoc)
+                            xml_doc.LoadXml(xmlObj)
                             link = New tfsdrs_Link()
 
                             link.Log = Me.log

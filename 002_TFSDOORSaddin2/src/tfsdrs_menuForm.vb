@@ -203,12 +203,12 @@ Public Class tfsdrs_MenuForm
         End If
     End Sub
     Private Sub SynchItems(ByRef idList As Microsoft.VisualBasic.Collection)
-        Dim h As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItem = Nothing
+        Dim wit As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItem = Nothing
         Dim workItemID As Integer = Nothing
         Dim activeDoc As Microsoft.VisualStudio.TeamFoundation.WorkItemTracking.IResultsDocument = Nothing
         Dim workItemColl As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
         Dim workItemStore As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItemStore = Nothing
-        Dim r As New tfsdrs_Report(Me, Me._main.log)
+        Dim report As New tfsdrs_Report(Me, Me._main.log)
         Dim newReport As Boolean = True
         Dim initMess As String = ""
         Dim prompText As String = ""
@@ -217,8 +217,8 @@ Public Class tfsdrs_MenuForm
             activeDoc = Me._ActiveDocument
             ' All work items in the results are indexed so that ids from any selection mode can be
             ' resolved.
-            For Each h In activeDoc.WorkItems
-                workItemColl.Add(h, h.Id.ToString)
+            For Each wit In activeDoc.WorkItems
+                workItemColl.Add(wit, wit.Id.ToString)
             Next
         End If
         prompText = Utils.centerMsg("Synchronizing " & idList.Count.ToString & " Do You Wish To Continue?", "", "", "", "")
@@ -236,13 +236,12 @@ Public Class tfsdrs_MenuForm
         Me.ProgressInit("", 0, idList.Count, 1)
         For Each workItemID In idList
             Me.ProgressStep()
-            h = workItemColl(workItemID.ToString)
+            wit = workItemColl(workItemID.ToString)
             ' Cancel is checked both before and after each item, so at most the item in progress
             ' finishes after Cancel.
             If Me._cancelPressed Then Exit For
-            ' newReport is True only on the first call, so one report object r covers the whole
-            ' batch.
-            Me._main.synchronizeWorkItem(h, r, newReport, initMess)
+            ' newReport is True only on the first call, so one report covers the whole batch.
+            Me._main.synchronizeWorkItem(wit, report, newReport, initMess)
             newReport = False
             If Me._cancelPressed Then Exit For
         Next
@@ -257,10 +256,10 @@ Public Class tfsdrs_MenuForm
     End Sub
     Private Sub startSynch()
         Dim activeDoc As Microsoft.VisualStudio.TeamFoundation.WorkItemTracking.IResultsDocument
-        Dim sn As Integer
+        Dim witId As Integer
         Dim idList As Microsoft.VisualBasic.Collection
         Dim targetItems As Integer
-        Dim h As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItem = Nothing
+        Dim wit As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItem = Nothing
         activeDoc = Nothing
         idList = New Microsoft.VisualBasic.Collection
         ' The item radio checked on this tab decides what is synchronized here.
@@ -271,20 +270,20 @@ Public Class tfsdrs_MenuForm
                 Case 1
                     ' Current takes only the first selected id, and none when nothing is selected.
                     If activeDoc.SelectedItemIds.Length > 0 Then
-                        sn = activeDoc.SelectedItemIds(0)
-                        idList.Add(sn)
+                        witId = activeDoc.SelectedItemIds(0)
+                        idList.Add(witId)
                     End If
                 Case 2
-                    For Each sn In activeDoc.SelectedItemIds
-                        idList.Add(sn)
+                    For Each witId In activeDoc.SelectedItemIds
+                        idList.Add(witId)
                     Next
                 Case 3
-                    For Each h In activeDoc.WorkItems
-                        idList.Add(h.Id)
+                    For Each wit In activeDoc.WorkItems
+                        idList.Add(wit.Id)
                     Next
                 Case 0  'Only one here now....
-                    sn = activeDoc.SelectedItemIds(0)
-                    idList.Add(sn)
+                    witId = activeDoc.SelectedItemIds(0)
+                    idList.Add(witId)
             End Select
 
             SynchItems(idList)
@@ -305,9 +304,9 @@ Public Class tfsdrs_MenuForm
         Dim targetDirection As Integer = 0
         Dim activeDoc As Microsoft.VisualStudio.TeamFoundation.WorkItemTracking.IResultsDocument = Nothing
         Dim idList As Microsoft.VisualBasic.Collection
-        Dim sn As Integer
+        Dim witId As Integer
         Dim targetItems As Integer = 0
-        Dim h As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItem = Nothing
+        Dim wit As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItem = Nothing
         startItemDirection = 1
         targetItemDirection = 1
         targetDirection = 0
@@ -339,16 +338,16 @@ Public Class tfsdrs_MenuForm
             Select Case startItemDirection
                 Case 1
                     If activeDoc.SelectedItemIds.Length > 0 Then
-                        sn = activeDoc.SelectedItemIds(0)
-                        idList.Add(sn)
+                        witId = activeDoc.SelectedItemIds(0)
+                        idList.Add(witId)
                     End If
                 Case 2
-                    For Each sn In activeDoc.SelectedItemIds
-                        idList.Add(sn)
+                    For Each witId In activeDoc.SelectedItemIds
+                        idList.Add(witId)
                     Next
                 Case 3
-                    For Each h In activeDoc.WorkItems
-                        idList.Add(h.Id)
+                    For Each wit In activeDoc.WorkItems
+                        idList.Add(wit.Id)
                     Next
             End Select
         End If

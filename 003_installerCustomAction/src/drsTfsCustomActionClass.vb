@@ -46,7 +46,7 @@ Imports System.Security.Permissions
         Dim regVal As String = ""
         Dim regAllAddins As String = ""
         Dim regAddin As String = ""
-        Dim valErrCode As Integer = -1
+        Dim compareResult As Integer = -1
         Dim found As Boolean = False
         ' Entries are compared trimmed and case-insensitively. A new path is prepended, e.g.
         ' "C:\a;C:\b" plus "C:\x" becomes "C:\x;C:\a;C:\b". An absent value yields "C:\x;". A
@@ -54,11 +54,11 @@ Imports System.Security.Permissions
         regVal = My.Computer.Registry.GetValue(regKey, regValName, Nothing)
         Dim regValsList As String()
         regValsList = Split(regVal, ";")
-        Dim histStr As String = ""
+        Dim trimmedAddin As String = ""
         For Each regAddin In regValsList
-            histStr = regAddin.Trim
-            valErrCode = StrComp(histStr, regAppendVal, CompareMethod.Text)
-            If (valErrCode = 0) Then
+            trimmedAddin = regAddin.Trim
+            compareResult = StrComp(trimmedAddin, regAppendVal, CompareMethod.Text)
+            If (compareResult = 0) Then
                 found = True
                 Exit For
             End If
@@ -72,7 +72,7 @@ Imports System.Security.Permissions
     Public Sub unInstallRegKey(ByVal regKey As String, ByVal regValName As String, ByVal regValue As String)
         Dim regVal As String = ""
         Dim regAllAddins As String = ""
-        Dim valErrCode As Integer = -1
+        Dim compareResult As Integer = -1
         ' Rebuilds the list without empty entries or matches of regValue. Kept entries retain
         ' their original spacing, and each one gets a trailing ';'. For example, "C:\x;C:\a" minus
         ' "C:\x" becomes "C:\a;". The value is rewritten even when nothing matched.
@@ -80,14 +80,14 @@ Imports System.Security.Permissions
         Dim regValsList As String()
         regValsList = Split(regVal, ";")
         Dim regAddin As String = ""
-        Dim histStr As String = ""
+        Dim trimmedAddin As String = ""
         Dim iAddin As Integer = 1
         Dim taddin As Integer = 0
         regVal = ""
         For Each regAddin In regValsList
-            histStr = regAddin.Trim
-            valErrCode = StrComp(histStr, regValue, CompareMethod.Text)
-            If (Len(histStr) > 0) And (valErrCode <> 0) Then
+            trimmedAddin = regAddin.Trim
+            compareResult = StrComp(trimmedAddin, regValue, CompareMethod.Text)
+            If (Len(trimmedAddin) > 0) And (compareResult <> 0) Then
                 regVal = regVal + regAddin + ";"
             End If
             iAddin = iAddin + 1
@@ -162,7 +162,7 @@ Imports System.Security.Permissions
         Dim filePopupCopyFrom As String
         Dim filePopupCopyTo As String
         Dim sndx As Integer
-        Dim lastSession As String = ""
+        Dim telelogicDir As String = ""
         copyFrom = ""
         copyTo = ""
         filePopupCopyFrom = ""
@@ -180,27 +180,27 @@ Imports System.Security.Permissions
         ' "C:\Program Files\Telelogic\". The install directory must contain "Telelogic"; otherwise
         ' InStr is 0 and only the first nine characters are kept.
         sndx = InStr(doorsInstallDir, "Telelogic")
-        lastSession = Left(doorsInstallDir, sndx + Len("Telelogic"))
+        telelogicDir = Left(doorsInstallDir, sndx + Len("Telelogic"))
         ' Version "9.1" uses a separate startup file; unInstallAction must pick the same name to
         ' delete it.
         If version.Equals("9.1", StringComparison.OrdinalIgnoreCase) Then
-            copyFrom = lastSession & "DOORS_TFS\addins\TFS\TFS_DOORS_startup_ncrpt91.inc"
+            copyFrom = telelogicDir & "DOORS_TFS\addins\TFS\TFS_DOORS_startup_ncrpt91.inc"
             copyTo = doorsInstallDir & "lib\dxl\startupFiles\TFS_DOORS_startup_ncrpt91.inc"
         Else
-            copyFrom = lastSession & "DOORS_TFS\addins\TFS\TFS_DOORS_startup_ncrpt.inc"
+            copyFrom = telelogicDir & "DOORS_TFS\addins\TFS\TFS_DOORS_startup_ncrpt.inc"
             copyTo = doorsInstallDir & "lib\dxl\startupFiles\TFS_DOORS_startup_ncrpt.inc"
         End If
-        tfsAddinPath = lastSession & "DOORS_TFS\addins"
-        dll_path = lastSession & "DOORS_TFS\TFS_DOORS_ADDIN\TFS_DOORS_addin2.dll"
+        tfsAddinPath = telelogicDir & "DOORS_TFS\addins"
+        dll_path = telelogicDir & "DOORS_TFS\TFS_DOORS_ADDIN\TFS_DOORS_addin2.dll"
         doorsConfigKey = doorsKey & "\Config"
         ' True overwrites an existing copy, so reinstalling does not fail.
         My.Computer.FileSystem.CopyFile(copyFrom, copyTo, True)
         appendRegKey(doorsConfigKey, "Addins", tfsAddinPath)
         modifyFile(dll_path, allUserDir)
-        modifyWiccFile(lastSession + "DOORS_TFS\TFS_DOORS_Addin\", allUserDir, "tfsdrs_WitTabControl.wicc", "TFS_DOORS_WitTabControl.dll")
-        modifyWiccFile(lastSession + "DOORS_TFS\TFS_DOORS_Addin\", allUserDir, "tfsdrs_WitHeaderControl.wicc", "TFS_DOORS_WitHeaderControl.dll")
+        modifyWiccFile(telelogicDir + "DOORS_TFS\TFS_DOORS_Addin\", allUserDir, "tfsdrs_WitTabControl.wicc", "TFS_DOORS_WitTabControl.dll")
+        modifyWiccFile(telelogicDir + "DOORS_TFS\TFS_DOORS_Addin\", allUserDir, "tfsdrs_WitHeaderControl.wicc", "TFS_DOORS_WitHeaderControl.dll")
 
-        filePopupCopyFrom = lastSession & "DOORS_TFS\addins\TFS\TFS_PopUPs.inc"
+        filePopupCopyFrom = telelogicDir & "DOORS_TFS\addins\TFS\TFS_PopUPs.inc"
         filePopupCopyTo = doorsInstallDir & "lib\dxl\config\formalPopupFiles\TFS_PopUPs.inc"
         My.Computer.FileSystem.CopyFile(filePopupCopyFrom, filePopupCopyTo, True)
     End Sub
@@ -253,7 +253,7 @@ Imports System.Security.Permissions
         Dim filePopupCopyFrom As String
         Dim filePopupCopyTo As String
         Dim sndx As Integer
-        Dim lastSession As String = ""
+        Dim telelogicDir As String = ""
 
         copyFrom = ""
         copyTo = ""
@@ -263,7 +263,7 @@ Imports System.Security.Permissions
         dll_path = ""
         doorsInstallDir = getDoorsInstallDir(doorsKey)
         sndx = InStr(doorsInstallDir, "Telelogic")
-        lastSession = Left(doorsInstallDir, sndx + Len("Telelogic"))
+        telelogicDir = Left(doorsInstallDir, sndx + Len("Telelogic"))
 
         If version.Equals("9.1", StringComparison.OrdinalIgnoreCase) Then
             copyTo = doorsInstallDir & "lib\dxl\startupFiles\TFS_DOORS_startup_ncrpt91.inc"
@@ -271,7 +271,7 @@ Imports System.Security.Permissions
             copyTo = doorsInstallDir & "lib\dxl\startupFiles\TFS_DOORS_startup_ncrpt.inc"
         End If
 
-        tfsAddinPath = lastSession & "DOORS_TFS\addins"
+        tfsAddinPath = telelogicDir & "DOORS_TFS\addins"
         ' DeleteFile throws when the file is absent, so a missing startup file also stops the
         ' popup deletion and the registry cleanup that follow.
         My.Computer.FileSystem.DeleteFile(copyTo)

@@ -27,9 +27,9 @@ Public Class tfsdrs_Link
     ''' holds a TFS URL, so links made without a proxy get none.
     ''' </summary>
     Public Sub initialize(ByRef wit As WorkItem, ByRef lnk As Link)
-        Dim sFilter As String = ""
-        sFilter = Utils.getLinkURL(lnk)
-        If sFilter.Length > 0 Then
+        Dim linkUrl As String = ""
+        linkUrl = Utils.getLinkURL(lnk)
+        If linkUrl.Length > 0 Then
             sourceWit = wit
             Link = lnk
             If Utils.isTfsUrl(lnk.Comment) Then

@@ -44,8 +44,8 @@ Public Class tfsdrs_Manager
         Get
             Return _doors
         End Get
-        Set(ByVal vsDte2 As tfsdrs_Doors)
-            _doors = vsDte2
+        Set(ByVal Value As tfsdrs_Doors)
+            _doors = Value
         End Set
     End Property
     '------------------------- report ------------------------------------------------
@@ -80,14 +80,14 @@ Public Class tfsdrs_Manager
         End If
     End Sub
     '------------------------- New ------------------------------------------------
-    Public Sub New(ByRef vsDte2 As Object)
+    Public Sub New(ByRef outLog As Object)
         Dim tempLog As tfsdrs_Log = Nothing
         Dim tempDoors As tfsdrs_Doors = Nothing
 
         ' The log is built first so the DOORS wrapper can share it. Either construction may fail
         ' silently, and that leaves its property Nothing, with tempLog passed as Nothing.
         Try
-            tempLog = New tfsdrs_Log(vsDte2)
+            tempLog = New tfsdrs_Log(outLog)
             log = tempLog
         Catch
             'log not opened

@@ -454,16 +454,16 @@ Partial Public Class tfsdrs_WitTabControl
         _manager.dragEntered(sender, e)
     End Sub
 
-    Private Sub tfsdrs_WitControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub tfsdrs_WitTabControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         tfsdrs_LinkListView.Show()
         tfsWitTab_Lbl1.Show()
     End Sub
 
     Private Sub tfsdrs_SynchBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tfsdrs_SynchBtn.Click
-        Dim tmp As String = ""
+        Dim errLog As String = ""
         ' Cancel is enabled only for the duration of the synchronize call.
         tfsdrs_CancelBtn.Enabled = True
-        _manager.synchronizeWorkItem(WorkItemDatasource, True, tmp)
+        _manager.synchronizeWorkItem(WorkItemDatasource, True, errLog)
         tfsdrs_CancelBtn.Enabled = False
     End Sub
 
@@ -491,20 +491,20 @@ Partial Public Class tfsdrs_WitTabControl
         ToolTip2.Hide(sender)
     End Sub
 
-    Private Sub Label1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tfsWitTab_Lbl1.MouseEnter
-        ' Entering the header label re-arms the drag start checked in Label1_MouseMove.
+    Private Sub tfsWitTab_Lbl1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tfsWitTab_Lbl1.MouseEnter
+        ' Entering the header label re-arms the drag start checked in tfsWitTab_Lbl1_MouseMove.
         _dragStarted = False
     End Sub
 
-    Private Sub Label1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles tfsWitTab_Lbl1.MouseHover
+    Private Sub tfsWitTab_Lbl1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles tfsWitTab_Lbl1.MouseHover
         ToolTip2.Show(TFS_GRAB_MESSAGE, sender)
     End Sub
 
-    Private Sub Label1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tfsWitTab_Lbl1.MouseLeave
+    Private Sub tfsWitTab_Lbl1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tfsWitTab_Lbl1.MouseLeave
         ToolTip2.Hide(sender)
     End Sub
 
-    Private Sub Label1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tfsWitTab_Lbl1.MouseMove
+    Private Sub tfsWitTab_Lbl1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tfsWitTab_Lbl1.MouseMove
         If _dragStarted Then
             Exit Sub
         End If

@@ -100,11 +100,11 @@ Public Class tfsdrs_drsProxyWit
         Return _synchChangedItems
     End Function
 
-    Public Function getProxyDoc(ByVal witId As Integer, ByRef ds As DocumentService, ByRef m_TeamFoundationServer As TeamFoundationServer) As IWorkItemDocument
+    Public Function getProxyDoc(ByVal witId As Integer, ByRef ds As DocumentService, ByRef tfs As TeamFoundationServer) As IWorkItemDocument
         getProxyDoc = Nothing
         ' This object is passed as the document's owner, so the document must later be released
         ' with Release(Me).
-        getProxyDoc = ds.GetWorkItem(m_TeamFoundationServer, witId, Me)
+        getProxyDoc = ds.GetWorkItem(tfs, witId, Me)
         If (Not getProxyDoc Is Nothing) Then
             _proxyDoc = getProxyDoc
         End If
@@ -283,11 +283,11 @@ Public Class tfsdrs_drsProxyWit
         Return isChanged
 
     End Function
-    Private Function getProxyDoc(ByVal witId As Integer, ByRef m_serviceProvider As IServiceProvider, ByRef m_TeamFoundationServer As TeamFoundationServer) As IWorkItemDocument
+    Private Function getProxyDoc(ByVal witId As Integer, ByRef serviceProvider As IServiceProvider, ByRef tfs As TeamFoundationServer) As IWorkItemDocument
         getProxyDoc = Nothing
         Dim documentService As DocumentService = Nothing
-        documentService = m_serviceProvider.GetService(GetType(DocumentService))
-        getProxyDoc = Me.getProxyDoc(witId, documentService, m_TeamFoundationServer)
+        documentService = serviceProvider.GetService(GetType(DocumentService))
+        getProxyDoc = Me.getProxyDoc(witId, documentService, tfs)
 
         If (Not getProxyDoc Is Nothing) Then
             _proxyDoc = getProxyDoc
