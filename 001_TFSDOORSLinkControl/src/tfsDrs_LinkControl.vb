@@ -43,9 +43,6 @@ Public Class tfsDrs_LinkControl
                 wit = controlHost.WorkItem
                 _controlHost = controlHost
 
-                Dim store As Microsoft.VisualStudio.TeamFoundation.WorkItemTracking.DocumentService = Nothing
-                Dim wid As Microsoft.VisualStudio.TeamFoundation.WorkItemTracking.IWorkItemDocument = Nothing
-
                 _docService = CType(controlHost.ServiceProvider.GetService(GetType(DocumentService)), DocumentService)
                 _tfs = controlHost.TeamFoundationServer
 
@@ -81,21 +78,16 @@ Public Class tfsDrs_LinkControl
 
     Public Function GetUpdatedLink() As Microsoft.TeamFoundation.WorkItemTracking.Client.Link Implements Microsoft.TeamFoundation.WorkItemTracking.Controls.IDialogControl.GetUpdatedLink
 
-        Dim linkRef As Link = Nothing
-
         ' This returns the link received in Initialize, or Nothing if Initialize did not store
         ' one.
-        linkRef = lnk
-        Return linkRef
+        Return lnk
 
     End Function
 
     Public Function GetDisplayName(ByVal linkTypeName As String) As String Implements Microsoft.TeamFoundation.WorkItemTracking.Controls.IDialogControl.GetDisplayName
 
         ' The same name is returned for every linkTypeName.
-        Dim displayName As String = Utils.DRS_LINK_TYPE
-
-        Return displayName
+        Return Utils.DRS_LINK_TYPE
 
     End Function
 
@@ -125,7 +117,7 @@ Public Class tfsDrs_LinkControl
         ' rounds halves to even, so an odd height drifts: 491 becomes 246, then 492 on expand.
         ' Initialize collapses once, so the designer height of 490 starts at 245.
         ht = CInt(Me.Height / 2)
-        Me.Height = CInt(ht)
+        Me.Height = ht
         MinusButton.Hide()
         MinusButton.Enabled = False
         PlusButton.BringToFront()
@@ -148,7 +140,7 @@ Public Class tfsDrs_LinkControl
         'Expand View
         SplitContainer1.Panel2Collapsed = False
         ht = CInt(Me.Height * 2)
-        Me.Height = CInt(ht)
+        Me.Height = ht
         PlusButton.Hide()
         PlusButton.Enabled = False
         MinusButton.BringToFront()
@@ -249,28 +241,21 @@ Public Class tfsDrs_LinkControl
     Public Sub AddLinkAttributeToForm(ByRef drsLnk As tfsdrs_Link, ByRef atrName As String, ByRef grid As ListView)
 
         Dim value As String = ""
-        Dim val1 As String
-        Dim val2 As String
-
-        val1 = ""
-        val2 = ""
 
         'This method will use the get and set property procedure names from the link object to extract the real values
         'The Get and Set coorospond directly to a DOORS attribute name...
         'ie: "URL" in the attribute name and a getter and setter 'URL' function exsist in the interface 'tfsdrs_ILink'
 
-        val1 = atrName
         value = drsLnk.getField(atrName)
         ' With numCol 4 the row gets two empty subitems after the value. The value is always
         ' SubItems(1), which ViewAttribute and the comparison read.
-        addItemToForm(grid, atrName, value, "", val2, 4)
+        addItemToForm(grid, atrName, value, "", "", 4)
 
     End Sub
 
 
     Private Sub displayRealTimeLinkData()
 
-        Dim vl As String = ""
         Dim key As String = ""
         Dim atr As XmlAttributeCollection
         Dim linkURL As String = ""
@@ -302,8 +287,8 @@ Public Class tfsDrs_LinkControl
                     atr = chNode.Attributes
                     ' Each child element must carry Name and Value attributes. A missing one makes
                     ' .Value throw, and nothing here catches it.
-                    key = atr.ItemOf("Name").Value.ToString
-                    val = atr.ItemOf("Value").Value.ToString
+                    key = atr.ItemOf("Name").Value
+                    val = atr.ItemOf("Value").Value
                     addItemToForm(tfsdrs_lcListView2, key, val, "", "", 2)
                 Next
 
@@ -326,7 +311,6 @@ Public Class tfsDrs_LinkControl
 
     Private Sub displayStaticRealData()
 
-        Dim vl As String = ""
         Dim key As String = ""
         Dim atr As XmlAttributeCollection
         Dim linkURL As String = ""
@@ -350,8 +334,8 @@ Public Class tfsDrs_LinkControl
 
             For Each chNode As XmlNode In childNode.ChildNodes
                 atr = chNode.Attributes
-                key = atr.ItemOf("Name").Value.ToString
-                val = atr.ItemOf("Value").Value.ToString
+                key = atr.ItemOf("Name").Value
+                val = atr.ItemOf("Value").Value
                 addItemToForm(tfsdrs_ListView1, key, val, "", "", 2)
             Next
 
@@ -395,17 +379,13 @@ Public Class tfsDrs_LinkControl
         Dim vl1 As String = ""
         Dim atrName As String = ""
         Dim atrValue As String = ""
-        Dim atrVal As String = ""
         Dim atr As XmlAttributeCollection
         Dim childNode As XmlNode = Nothing
         Dim val As String = ""
         Dim xmlDoc As XmlDocument = Nothing
         Dim linkURL As String = ""
-        Dim drs As tfsdrs_Doors = Nothing
         Dim lvitem As ListViewItem = Nothing
-        Dim lvsub As ListViewItem.ListViewSubItem = Nothing
         Dim errMsg As String = ""
-        Dim synchCancel As Boolean = False
         Dim ndx As Integer = 0
 
         ' Expand enables this button, but it is turned off here. It comes back on only when a
@@ -415,8 +395,7 @@ Public Class tfsDrs_LinkControl
         'This displays the link attribute values in a list view control
         linkURL = getLinkURL(lnk)
         If linkURL.Length > 0 Then
-            drs = _drs
-            val = drs.getRequirementInfo(linkURL, DoorsTypeLibrary.I_TYPE.Requirement, errMsg)
+            val = _drs.getRequirementInfo(linkURL, DoorsTypeLibrary.I_TYPE.Requirement, errMsg)
 
             If errMsg.Length = 0 Then
 
@@ -424,14 +403,13 @@ Public Class tfsDrs_LinkControl
                 xmlDoc.XmlResolver = Nothing
                 xmlDoc.LoadXml(val)
                 childNode = xmlDoc.DocumentElement
-                synchCancel = False
 
                 tfsdrs_ListView1.Items.Clear()
 
                 For Each chNode As XmlNode In childNode.ChildNodes
                     atr = chNode.Attributes
-                    atrName = atr.ItemOf("Name").Value.ToString
-                    atrValue = atr.ItemOf("Value").Value.ToString
+                    atrName = atr.ItemOf("Name").Value
+                    atrValue = atr.ItemOf("Value").Value
                     addItemToForm(tfsdrs_ListView1, atrName, atrValue, "", "", 2)
 
                     'Synchronize Dialog
@@ -452,7 +430,6 @@ Public Class tfsDrs_LinkControl
                             ' with the current one.
                             If vl1.Equals(atrValue) = False Then
                                 If doSynch Then
-                                    synchCancel = True
                                     ' Synch mode copies the current value into the imported list
                                     ' and clears any red highlight left by an earlier comparison.
                                     lvitem.SubItems(1).Text = atrValue
@@ -536,16 +513,13 @@ Public Class tfsDrs_LinkControl
 
         Dim lnkAtr As String = ""
 
-        Dim drs As tfsdrs_Doors = Nothing
-
         'URL
         AddLinkAttributeToForm(_drsLink, "URL", tfsdrs_lcListView)
 
         ' Add new attributes from DOORS
-        drs = _drs
         ' When _drs is Nothing, only the URL row is shown.
-        If Not drs Is Nothing Then
-            For Each lnkAtr In drs.staticList
+        If Not _drs Is Nothing Then
+            For Each lnkAtr In _drs.staticList
                 AddLinkAttributeToForm(_drsLink, lnkAtr, tfsdrs_lcListView)
             Next
 

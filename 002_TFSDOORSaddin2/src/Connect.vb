@@ -50,15 +50,8 @@ Public Class Connect
 
     ' retrieve the DocumentService object
     Public Function getDocService() As Microsoft.VisualStudio.TeamFoundation.WorkItemTracking.DocumentService
-        Dim docService As WorkItemTracking.DocumentService
-        Dim bob = Nothing
-        docService = Nothing
         ' Nothing when the host has no service registered under this name.
-        bob = _addInInstance.DTE.GetObject(TFS_DOCUMENT_SERVICE)
-        If Not bob Is Nothing Then
-            docService = bob
-        End If
-        Return docService
+        Return _addInInstance.DTE.GetObject(TFS_DOCUMENT_SERVICE)
     End Function
 
     ''' <summary>
@@ -68,7 +61,7 @@ Public Class Connect
         Dim active As WorkItemTracking.IWorkItemTrackingDocument = Nothing
         Dim sFileName = ""
         ' With no document open this throws; getTeamServer's Catch turns that into Nothing.
-        sFileName = _applicationObject.ActiveDocument.FullName.ToString
+        sFileName = _applicationObject.ActiveDocument.FullName
         Try
             active = getDocService.FindDocument(sFileName, Me)
         Finally
@@ -85,10 +78,6 @@ Public Class Connect
     ''' </summary>
     Private Function getTeamServer() As Microsoft.TeamFoundation.Client.TeamFoundationServer
         Dim iwDoc As WorkItemTracking.IWorkItemTrackingDocument
-        Dim projContext As Microsoft.VisualStudio.TeamFoundation.ProjectContextExt = Nothing
-        Dim sProjectName = ""
-        Dim sWitName = ""
-        Dim sItemUri = ""
         Dim tfsServer As Microsoft.TeamFoundation.Client.TeamFoundationServer = Nothing
         Try
             iwDoc = getActiveDocument()
@@ -137,9 +126,7 @@ Public Class Connect
     ''' </summary>
     Public Sub doorsNavigate(ByVal id As Integer)
         Dim docService As WorkItemTracking.DocumentService
-        Dim wit As WorkItem = Nothing
         Dim iwtDoc As IWorkItemDocument = Nothing
-        Dim bob = Nothing
         docService = Nothing
         MsgBox("made it.. " + id.ToString)
   
@@ -283,8 +270,6 @@ Public Class Connect
     Private Sub dumpWindows(ByRef appObject As DTE2)
         Dim doc As Document
         Dim uihwin As Window = appObject.Windows.Item("{3AE79031-E1BC-11D0-8F78-00A0C9110057}")
-        Dim cursDoc As Document = Nothing
-        Dim cursWin As Window = Nothing
         For Each doc In appObject.DTE.Documents
         Next
 

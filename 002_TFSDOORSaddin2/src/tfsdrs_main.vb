@@ -146,10 +146,9 @@ Private _menuFrm As tfsdrs_MenuForm
     Public Function getActiveDocument() As IWorkItemTrackingDocument
         Dim activeDoc As IWorkItemTrackingDocument = Nothing
 
-        Dim dsrv As DocumentService
         Dim docName As String = ""
 
-        docName = Me._applicationObject.ActiveDocument.FullName.ToString()
+        docName = Me._applicationObject.ActiveDocument.FullName
 
         Try
             activeDoc = Me.getDocService.FindDocument(docName, Me)
@@ -300,9 +299,7 @@ Private _menuFrm As tfsdrs_MenuForm
 
     Private Sub saveOccured(ByVal sender As Object, ByVal e As EventArgs)
         Dim doc As IWorkItemTrackingDocument = Nothing
-        Dim resDoc As IResultsDocument = Nothing
         Dim wiDoc As IWorkItemDocument = Nothing
-        Dim newWit As WorkItem = Nothing
 
         If Not TypeOf sender Is IWorkItemTrackingDocument Then
         Else
@@ -332,7 +329,6 @@ Private _menuFrm As tfsdrs_MenuForm
 
     Private Sub dragDropOccured(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
         Dim doc As IWorkItemTrackingDocument = Nothing
-        Dim dropText As String = ""
         Dim wit As WorkItem = Nothing
         Dim droppedUrl As String = ""
 
@@ -451,11 +447,8 @@ Private _menuFrm As tfsdrs_MenuForm
                     Me._menuFrm.setActiveDocument(Me.getActiveDocument())
                     initGood = True
                 Else
-                    Dim queryName As String = ""
                     Dim query As String = "SELECT [System.Rev], [System.AreaPath], [System.Id], [System.WorkItemType], [System.State], [System.AssignedTo], [System.Title] FROM WorkItems WHERE [System.TeamProject] = @project ORDER BY [System.AreaPath]"
 
-                    Dim newQuery As IQueryDocument = Nothing
-                    Dim idocCount As IResultsDocument = Nothing
                     Utils.myMsgBox(vbCrLf & requeryMsg)
 
                 End If
@@ -525,7 +518,6 @@ Private _menuFrm As tfsdrs_MenuForm
 
     Public Function refreshTFSDRS_Form() As Boolean
         Dim successful As Boolean = False
-        Dim kwit As WorkItem = Nothing
         Dim docName As String = ""
         Dim docSvc As DocumentService = Nothing
         Dim activeDoc As IWorkItemTrackingDocument = Nothing
@@ -544,7 +536,7 @@ Private _menuFrm As tfsdrs_MenuForm
 
         docSvc = Me.getDocService()
         If docSvc IsNot Nothing Then
-            docName = Me.applicationObject.ActiveDocument.FullName.ToString
+            docName = Me.applicationObject.ActiveDocument.FullName
             Try
                 activeDoc = docSvc.FindDocument(docName, Me)
                 If activeDoc IsNot Nothing Then
@@ -612,12 +604,9 @@ Private _menuFrm As tfsdrs_MenuForm
     Public Function deleteWorkItemLink(ByVal tempWit As WorkItem, ByVal lnkObj As tfsdrs_Link) As Boolean
         Dim success As Boolean = False
         Dim httpLink As String = ""
-        Dim doorsLinks As String = ""
         Dim workItemDocument As IWorkItemDocument = Nothing
         Dim kwit As WorkItem = Nothing
-        Dim links As Integer = 0
         Dim errMsg As String = ""
-        Dim lnk As Link = Nothing
 
         Me._cform.ProgressInit("Deleting Link....", 1, 6, 1)
         Me._cform.ProgressStep()
@@ -699,12 +688,11 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim success As Boolean = False
         Dim workItemDocument As IWorkItemDocument = Nothing
         Dim link As tfsdrs_Link = Nothing
-        Dim links As Integer = -1
         Dim httpLink As String = ""
 
         ' The root element must carry a URL attribute. If it is absent, Attributes returns Nothing
         ' and reading Value throws to the caller.
-        httpLink = xml_doc.DocumentElement.Attributes("URL").Value.ToString
+        httpLink = xml_doc.DocumentElement.Attributes("URL").Value
 
         ' An existing link with the same URL counts as success without opening or saving the work
         ' item.
@@ -776,7 +764,6 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim canWrite As Boolean = False
         Dim isDeleted As Boolean = False
         Dim xml_doc As New System.Xml.XmlDocument()
-        Dim linkCnt As Integer = 0
 
         Me.doLog("createWitLinkAfterDragDrop " & tempWit.Id.ToString & "Rev. " & tempWit.Rev.ToString & " url " & url)
         xmlObjString = Me.doorsClass.getResult(errMsg)
@@ -823,13 +810,8 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim xml_doc As System.Xml.XmlDocument
         Dim doorsSelections As System.Xml.XmlNode = Nothing
         Dim linkCreated As Boolean = False
-        Dim xmlObjString As System.Xml.XmlNode = Nothing
         Dim xmlObjNode As System.Xml.XmlNode = Nothing
-        Dim xml_tempObject As System.Xml.XmlNode = Nothing
         Dim doorsObject As String = ""
-        Dim moduleName As String = ""
-        Dim objectId As String = ""
-        Dim kwit As WorkItem = Nothing
         Dim itemCount As Integer = 0
         Dim wid As Integer = 0
         Dim workItemDocument As IWorkItemDocument = Nothing
@@ -837,8 +819,6 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim tsServer As TeamFoundationServer = Me.getTeamServer
         Dim docSvc As DocumentService = Me.getDocService
         Dim linkCount As Integer = 0
-        Dim objHeading As String = ""
-        Dim objTitle As String = ""
         Dim linkedUrls As Integer = 0
         Dim selectedItems As Integer = 0
         Dim answer As MsgBoxResult = MsgBoxResult.Cancel
@@ -852,7 +832,6 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim msg As String = ""
         Dim valueCollection As New Collection
         Dim warnings As String = ""
-        Dim linkReport As tfsdrs_Report = Nothing
         Dim seriesSynch As tfsdrs_Doors.DRS_SYNCH_SERIES
 
         '  doorsSelections is only the Doors Object from doorsNG 
@@ -1026,7 +1005,6 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim object_list As New System.Xml.XmlDocument()
         Dim doorsSelections As System.Xml.XmlNode = Nothing
         Dim linkCreated As Boolean = False
-        Dim xmlObjString As System.Xml.XmlNode = Nothing
         Dim xmlObjNode As System.Xml.XmlNode = Nothing
         Dim xml_nextObj As System.Xml.XmlNode = Nothing
         Dim objAttr As System.Xml.XmlAttributeCollection
@@ -1036,7 +1014,6 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim objText As String = ""
         Dim objectId As String = ""
         Dim moduleName As String = ""
-        Dim newWit As WorkItem = Nothing
         Dim itemCount As Integer = 0
         Dim workItemDocument As IWorkItemDocument = Nothing
         Dim tfsProject As String = Me.getProjectName
@@ -1228,7 +1205,6 @@ Private _menuFrm As tfsdrs_MenuForm
 
         Dim linkCount As Integer = 0
         Dim link As tfsdrs_Link = Nothing
-        Dim existingDocLinks As Collection = Nothing
         Dim docSvc As DocumentService
         Dim tsServer As TeamFoundationServer
         Dim witLink As Link = Nothing
@@ -1237,12 +1213,8 @@ Private _menuFrm As tfsdrs_MenuForm
         Dim synchronized As Boolean = False
         Dim targetUrl As String = ""
         Dim wit As WorkItem = Nothing
-        Dim wiDoc As IWorkItemDocument = Nothing
-        Dim xmlDoc As New System.Xml.XmlDocument
-        Dim errorMsg As String = ""
 
         Dim linkStatus As Integer = 0
-        existingDocLinks = New Collection
 
         docSvc = Me.getDocService
         tsServer = inWit.Store.TeamFoundationServer
@@ -1349,7 +1321,6 @@ Private _menuFrm As tfsdrs_MenuForm
     Public Sub ReloadDocuments()
         Dim doc As IWorkItemTrackingDocument = Nothing
 
-        Dim resDoc As IResultsDocument = Nothing
         Dim activeDoc As IWorkItemTrackingDocument = Nothing
 
         ' Each document is found again by its CanonicalId under this object's hold, reloaded, then

@@ -140,7 +140,6 @@ Public Class tfsdrs_mainFrm
         Dim linkMGR As New tfsdrs_Link
         Dim item As ListViewItem
         Dim comment As String = ""
-        Dim descText As String = ""
         Dim Ltitle As String = ""
         Dim Ldescription As String = ""
         linkMGR.initialize(wit, lnk)
@@ -162,7 +161,6 @@ Public Class tfsdrs_mainFrm
 
     Private Sub displayWitLinks(ByRef wit As WorkItem)
         Dim lnk As Link = Nothing
-        Dim errMsg As String = ""
         dolog("mainForm:displayWitLinks:: " & wit.Id.ToString & "Rev. " & wit.Rev.ToString)
         'clear existing links
         tfsdrs_LinkListView.Items.Clear()
@@ -274,17 +272,11 @@ Public Class tfsdrs_mainFrm
     Private Sub tfsdrs_SynchBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tfsdrs_SynchBtn.Click
         Dim wit As WorkItem = Nothing
         Dim item As ListViewItem = Nothing
-        Dim currentBaseline As String = ""
         Dim latestBaseline As String = ""
         Dim synchCount As Integer = 0
         Dim continues As Boolean = True
         Dim val As New Microsoft.VisualBasic.Collection
-        Dim doit As Boolean = False
 
-        Dim wsWit As WorkItemStore = Nothing
-        Dim linkIndex As Integer = 0
-        Dim item2 As WorkItem = Nothing
-        Dim index As Integer = 0
         Dim workItems As New Microsoft.VisualBasic.Collection
         ' Each click starts a new report.
         _report = New tfsdrs_Report(Me, main.log)
@@ -439,7 +431,6 @@ Public Class tfsdrs_mainFrm
     Private Sub tfsdrs_WitListView_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles tfsdrs_WitListView.DragDrop
         Dim uris As String = ""
         Dim wit As WorkItem = Nothing
-        Dim msg As String = ""
 
         Dim errMsg As String = ""
         ' No DragLeave follows a drop, so the drop ends what DragEnter started.
@@ -504,12 +495,10 @@ Public Class tfsdrs_mainFrm
         End If
 
         'DOORS: Change target item if cursor is moved onto a new item
-        Dim w_lview As ListView = tfsdrs_WitListView
         ' Drag coordinates arrive in screen space and must be converted before the hit test.
-        Dim locationCursor As Point = w_lview.PointToClient(New Point(e.X, e.Y))
+        Dim locationCursor As Point = tfsdrs_WitListView.PointToClient(New Point(e.X, e.Y))
 
         Dim selected As ListViewItem = tfsdrs_WitListView.GetItemAt(locationCursor.X, locationCursor.Y)
-        Dim item As ListViewItem = Nothing
 
 
         If selected Is Nothing Then
@@ -550,7 +539,6 @@ Public Class tfsdrs_mainFrm
     ''' Delete Link is enabled only while a link row is selected.
     ''' </summary>
     Private Sub linkListActions()
-        Dim errMsg As String = ""
 
         Dim selcount As Integer = 0
         Try
@@ -577,7 +565,6 @@ Public Class tfsdrs_mainFrm
 
     Private Sub tfsdrs_LinkListView_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tfsdrs_LinkListView.MouseDoubleClick
         Dim lnk As tfsdrs_Link = Nothing
-        Dim errMsg As String = ""
 
         Try
             lnk = getSelectedListViewObject(tfsdrs_LinkListView)

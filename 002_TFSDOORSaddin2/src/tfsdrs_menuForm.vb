@@ -207,7 +207,6 @@ Public Class tfsdrs_MenuForm
         Dim workItemID As Integer = Nothing
         Dim activeDoc As Microsoft.VisualStudio.TeamFoundation.WorkItemTracking.IResultsDocument = Nothing
         Dim workItemColl As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
-        Dim workItemStore As Microsoft.TeamFoundation.WorkItemTracking.Client.WorkItemStore = Nothing
         Dim report As New tfsdrs_Report(Me, Me._main.log)
         Dim newReport As Boolean = True
         Dim initMess As String = ""
@@ -298,7 +297,6 @@ Public Class tfsdrs_MenuForm
     End Sub
     Private Sub createLinks()
         Dim defaultMsg As String = ""
-        Dim itemNumber As Integer = 0
         Dim startItemDirection As Integer = 1
         Dim targetItemDirection As Integer = 1
         Dim targetDirection As Integer = 0
@@ -312,7 +310,6 @@ Public Class tfsdrs_MenuForm
         targetDirection = 0
         activeDoc = Nothing
         idList = New Microsoft.VisualBasic.Collection
-        itemNumber = 0
         targetItems = Me.getCheckedNum(Me.drsLnkTab_Items2Lnk)
         If Me.drsLnkTab_Radio2Tfs.Checked Then
             targetDirection = 1

@@ -44,7 +44,6 @@ Imports System.Security.Permissions
 
     Public Sub appendRegKey(ByVal regKey As String, ByVal regValName As String, ByVal regAppendVal As String)
         Dim regVal As String = ""
-        Dim regAllAddins As String = ""
         Dim regAddin As String = ""
         Dim compareResult As Integer = -1
         Dim found As Boolean = False
@@ -71,7 +70,6 @@ Imports System.Security.Permissions
 
     Public Sub unInstallRegKey(ByVal regKey As String, ByVal regValName As String, ByVal regValue As String)
         Dim regVal As String = ""
-        Dim regAllAddins As String = ""
         Dim compareResult As Integer = -1
         ' Rebuilds the list without empty entries or matches of regValue. Kept entries retain
         ' their original spacing, and each one gets a trailing ';'. For example, "C:\x;C:\a" minus
@@ -81,8 +79,6 @@ Imports System.Security.Permissions
         regValsList = Split(regVal, ";")
         Dim regAddin As String = ""
         Dim trimmedAddin As String = ""
-        Dim iAddin As Integer = 1
-        Dim taddin As Integer = 0
         regVal = ""
         For Each regAddin In regValsList
             trimmedAddin = regAddin.Trim
@@ -90,7 +86,6 @@ Imports System.Security.Permissions
             If (Len(trimmedAddin) > 0) And (compareResult <> 0) Then
                 regVal = regVal + regAddin + ";"
             End If
-            iAddin = iAddin + 1
         Next
         My.Computer.Registry.SetValue(regKey, regValName, regVal)
     End Sub
@@ -113,7 +108,6 @@ Imports System.Security.Permissions
         Dim aKey As String
         Dim maxVer As Double = 0
         Dim tmpVer As Double = 0
-        Dim aKeyStr As String = ""
         Dim lastKeyStr As String = ""
         regMan = Microsoft.Win32.Registry.LocalMachine
         doorsKey = regMan.OpenSubKey("Software\Telelogic\DOORS", True)
@@ -212,7 +206,6 @@ Imports System.Security.Permissions
         ' No resolver means external DTDs or entities referenced by the file are not fetched.
         xmld.XmlResolver = Nothing
         Dim xmln As XmlNode
-        Dim xmlAttr As XmlAttribute = Nothing
         wiccFile = allUserDir & "\Microsoft\Team Foundation\Work Item Tracking\Custom Controls\9.0\" & wiccFileName
 
         xmld.Load(wiccFile)
@@ -231,7 +224,6 @@ Imports System.Security.Permissions
         xmld = New XmlDocument()
         xmld.XmlResolver = Nothing
         Dim xmln As XmlNode
-        Dim xmlAttr As XmlAttribute = Nothing
         addinFile = allUserDir & "\Microsoft\MSEnvShared\Addins\TFS_DOORS_Addin2.AddIn"
         xmld.Load(addinFile)
         ' Expects Addin directly under the root and Assembly under Addin.
@@ -246,21 +238,13 @@ Imports System.Security.Permissions
     Public Sub unInstallAction(ByVal doorsKey As String, ByRef version As String)
         Dim doorsConfigKey As String = ""
         Dim doorsInstallDir As String = ""
-        Dim copyFrom As String
         Dim copyTo As String
         Dim tfsAddinPath As String
-        Dim dll_path As String
-        Dim filePopupCopyFrom As String
-        Dim filePopupCopyTo As String
         Dim sndx As Integer
         Dim telelogicDir As String = ""
 
-        copyFrom = ""
         copyTo = ""
-        filePopupCopyFrom = ""
-        filePopupCopyTo = ""
         tfsAddinPath = ""
-        dll_path = ""
         doorsInstallDir = getDoorsInstallDir(doorsKey)
         sndx = InStr(doorsInstallDir, "Telelogic")
         telelogicDir = Left(doorsInstallDir, sndx + Len("Telelogic"))
@@ -283,8 +267,6 @@ Imports System.Security.Permissions
 
     <SecurityPermission(SecurityAction.Demand)> _
     Public Overrides Sub Install(ByVal stateSaver As System.Collections.IDictionary)
-        Dim strsomething As String = ""
-        Dim paramval As String = Context.Parameters("INSTALLDIR")
         ' VERSION_CHOICE is both the registry subkey name and the version compared against "9.1".
         Dim doorsVersion As String = Context.Parameters("VERSION_CHOICE")
         Dim allUserDir As String = Context.Parameters("ALLUSERPROFILE")

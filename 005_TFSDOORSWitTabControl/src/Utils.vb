@@ -163,14 +163,12 @@ Module Utils
     Public Sub stringList2Collection(ByVal s As String, ByVal c As Collection)
         Dim ss() As String
         Dim i As Integer
-        Dim itmp As String
         ss = Split(s, "|")
         i = 0
         Dim siz As Integer = ss.Length
         If siz > 0 Then
             While (i < siz)
-                itmp = ss(i)
-                c.Add(itmp)
+                c.Add(ss(i))
                 i = i + 1
             End While
         End If
@@ -203,7 +201,6 @@ Module Utils
         Dim rtn As Boolean = False
         Dim iVal As Integer
         iVal = 0
-        Dim st As String = "DOORS Database: / - DOORS"
         If (iVal <> 0) Then
             rtn = True
         End If
@@ -229,19 +226,12 @@ Module Utils
     ''' Link types other than Hyperlink and ExternalLink return an empty string.
     ''' </summary>
     Public Function getLinkURL(ByVal lnk As Object) As String
-        Dim hLink As Hyperlink
-        Dim eLink As ExternalLink
         Dim firstValue As String = ""
 
-        eLink = Nothing
-        hLink = Nothing
-
         If TypeOf lnk Is Hyperlink Then
-            hLink = CType(lnk, Hyperlink)
-            firstValue = hLink.Location
+            firstValue = CType(lnk, Hyperlink).Location
         ElseIf TypeOf lnk Is ExternalLink Then
-            eLink = CType(lnk, ExternalLink)
-            firstValue = eLink.LinkedArtifactUri
+            firstValue = CType(lnk, ExternalLink).LinkedArtifactUri
         End If
 
         Return (firstValue)

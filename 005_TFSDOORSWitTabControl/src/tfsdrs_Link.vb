@@ -384,11 +384,8 @@ Public Class tfsdrs_Link
         deleteWorkItemLink = False
         Dim index As Integer = 0
         Dim urlString As String = ""
-        Dim lnk As Link = Nothing
 
         Try
-            lnk = Me.Link
-
             urlString = getTargetUrl()
 
             ' getIndex searches the sourceWit property, not the parameter, so both should refer to

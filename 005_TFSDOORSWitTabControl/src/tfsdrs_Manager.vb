@@ -81,20 +81,15 @@ Public Class tfsdrs_Manager
     End Sub
     '------------------------- New ------------------------------------------------
     Public Sub New(ByRef outLog As Object)
-        Dim tempLog As tfsdrs_Log = Nothing
-        Dim tempDoors As tfsdrs_Doors = Nothing
-
         ' The log is built first so the DOORS wrapper can share it. Either construction may fail
-        ' silently, and that leaves its property Nothing, with tempLog passed as Nothing.
+        ' silently, and that leaves its property Nothing, with log passed as Nothing.
         Try
-            tempLog = New tfsdrs_Log(outLog)
-            log = tempLog
+            log = New tfsdrs_Log(outLog)
         Catch
             'log not opened
         End Try
         Try
-            tempDoors = New tfsdrs_Doors(tempLog)
-            doorsClass = tempDoors
+            doorsClass = New tfsdrs_Doors(log)
         Catch
             'doors not opened
         End Try
@@ -122,14 +117,13 @@ Public Class tfsdrs_Manager
                                   ByRef errMsg As String) As Boolean
         doLog("createWitLink")
         Dim answer As Boolean = False
-        Dim objId As Integer = -1
         Dim nextLink As tfsdrs_Link = Nothing
         Dim drsUrl As String = ""
 
         ' With results Ignore no DOORS XML was loaded, so the URL passed in is used. Otherwise this
         ' runs outside the Try, so a document without a URL attribute throws to the caller instead
         ' of returning False.
-        If results = MsgBoxResult.Ignore Then drsUrl = url Else drsUrl = xml_doc.DocumentElement.Attributes.ItemOf("URL").Value.ToString
+        If results = MsgBoxResult.Ignore Then drsUrl = url Else drsUrl = xml_doc.DocumentElement.Attributes.ItemOf("URL").Value
 
         ' An existing identical link counts as success. It returns True without creating anything
         ' and leaves the reason in errMsg.
@@ -160,14 +154,6 @@ Public Class tfsdrs_Manager
         Dim success As Boolean = False
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Dim errMsg As String = ""
-        Dim result As String
-        Dim urlId As Integer
-        Dim answer As Boolean
-        Dim urlTitle As String
-        Dim doorsWit As WorkItem = Nothing
-        Dim rev As Integer = 0
-        Dim docId As Integer
-        Dim artifactModule As String = ""
         Dim msg As String
         Dim message As String = "Do You Wish To Continue?"
         Dim results As MsgBoxResult
@@ -185,17 +171,16 @@ Public Class tfsdrs_Manager
 
         errMsg = ""
         Try
-            doorsWit = tempWit
-            lnkObj.sourceWit = doorsWit
+            lnkObj.sourceWit = tempWit
             lnkObj.DoorsClass = doorsClass
-            success = lnkObj.deleteWorkItemLink(getDocService, doorsWit, errMsg)
+            success = lnkObj.deleteWorkItemLink(getDocService, tempWit, errMsg)
 
             ' With suppression on, nothing is saved here and no message is shown. The caller must
             ' save the work item after the batch of deletions.
             If (supression = False) Then    'if not in any type of spree
                 If (success = True) Then
-                    If (doorsWit.IsDirty) Then
-                        doorsWit.Save()
+                    If (tempWit.IsDirty) Then
+                        tempWit.Save()
                         success = True
                     End If
                 End If
@@ -224,7 +209,6 @@ Public Class tfsdrs_Manager
         Dim results As MsgBoxResult = MsgBoxResult.Ok
         Dim ex As Exception
         Dim xml_doc As XmlDocument
-        Dim x As Integer = 0
         xml_doc = New XmlDocument
 
         doLog("createWitLinkAfterDragDrop " & tempWit.Id.ToString & "Rev. " & tempWit.Rev.ToString & " url " & drsUrl)
@@ -319,19 +303,10 @@ Public Class tfsdrs_Manager
     '------------------------ synchronizeWorkItem ------------------------------------------------
     Public Function synchronizeWorkItem(ByRef inWit As WorkItem, ByRef firstTime As Boolean, _
                                         ByRef errLog As String) As Boolean
-        Dim success As Boolean = False
-        Dim currUrl As String = ""
-        Dim cancelDelete As Boolean = False
         Dim wit As WorkItem = Nothing
-        Dim xml_doc As New XmlDocument
-        Dim inData As String = ""
-        Dim errs As Integer = 0
         Dim linkHdl As tfsdrs_Link = Nothing
-        Dim tempColl As New Collection
         Dim dialogText As String = ""
         Dim docSvc As DocumentService
-        Dim rc As Integer = 0
-        Dim doorsDeleted As Integer = 0
         Dim tfs As TeamFoundationServer
 
         Dim msg As String = ""
@@ -567,11 +542,9 @@ badExit:
     Public Function doDrop(ByVal sender As Object, _
                             ByVal e As System.Windows.Forms.DragEventArgs) As Boolean
 
-        Dim dragData As String = ""
         Dim wit As WorkItem = Nothing
         Dim resultStr As String = ""
         Dim success As Boolean = False
-        Dim url As String = ""
         Dim drsUrl As String = ""
         Dim errMsg As String = ""
 

@@ -175,7 +175,6 @@ Partial Public Class tfsdrs_WitTabControl
         Dim cmt As String = ""
         Dim dsc As String
         Dim ttl As String = ""
-        Dim tmp As String = ""
         Dim lnkUrl As String
 
         dsc = ""
@@ -206,7 +205,6 @@ Partial Public Class tfsdrs_WitTabControl
 
     Private Sub displayWitLinks(ByRef wit As WorkItem)
         Dim lnk As Link = Nothing
-        Dim tmp As String = ""
         doLog("mainForm:displayWitLinks:: " & wit.Id.ToString & "Rev. " & wit.Rev.ToString)
         ' Clearing first keeps a refresh from duplicating rows.
         Me.tfsdrs_LinkListView.Items.Clear()
@@ -235,7 +233,6 @@ Partial Public Class tfsdrs_WitTabControl
         Dim nLinks As Integer = 0
         Dim userResp As MsgBoxResult = MsgBoxResult.No
         Dim multiLinks As Boolean
-        Dim confirmDeletes As Boolean = False
         Dim report As tfsdrs_Report = Nothing
 
         multiLinks = False
@@ -347,7 +344,6 @@ Partial Public Class tfsdrs_WitTabControl
 
     Private Sub tfsdrs_LinkListView_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tfsdrs_LinkListView.MouseDoubleClick
         Dim tfsLink As tfsdrs_Link = Nothing
-        Dim tmp As String = ""
         Try
             tfsLink = tfsdrs_LinkListView.SelectedItems(0).Tag
             If Not tfsLink Is Nothing Then
@@ -363,7 +359,6 @@ Partial Public Class tfsdrs_WitTabControl
 
     Private Sub tfsdrs_NavigateBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tfsdrs_NavigateBtn.Click
         Dim tfsLink As tfsdrs_Link = Nothing
-        Dim tmp As String = ""
         Try
             tfsLink = tfsdrs_LinkListView.SelectedItems(0).Tag
             If Not tfsLink Is Nothing Then
@@ -410,7 +405,6 @@ Partial Public Class tfsdrs_WitTabControl
 
     Private Sub tfsdrs_ShowProxyBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tfsdrs_ShowProxyBtn.Click
         Dim tfsLink As tfsdrs_Link = Nothing
-        Dim tmp As String = ""
         Dim newWorkItem As WorkItem = WorkItemDatasource
 
         Try

@@ -157,10 +157,8 @@ Public Class tfsdrs_drsProxyWit
     Public Function createNewProxy(ByRef wit As WorkItem, ByRef docService As DocumentService, ByRef tfsServer As TeamFoundationServer, ByRef errMsg As String) As Boolean
         Dim ProjectName As String = ""
 
-        Dim Proj As Project = Nothing
         createNewProxy = False
         Dim areaPath As String = ""
-        Dim relLink As RelatedLink = Nothing
         ProjectName = getProjectName(wit)
         Try
             WorkItemDoc = docService.CreateWorkItem(tfsServer, ProjectName, Utils.DRS_PROXY_TYPE, Me)
@@ -251,7 +249,6 @@ Public Class tfsdrs_drsProxyWit
         Dim fldName As String = ""
         Dim fldValue As String = ""
         Dim attrs As XmlAttributeCollection
-        Dim id As Integer = -1
         Dim fldErr As String = ""
 
         Dim isChanged As Boolean = False
@@ -312,7 +309,6 @@ Public Class tfsdrs_drsProxyWit
 
     Public Function SetFieldAsString(ByRef fieldName As String, ByRef value As String, ByRef errMsg As String) As Boolean
         Dim fld As Field = Nothing
-        Dim rptTxt As String = ""
         SetFieldAsString = False
 
         Dim isChanged As Boolean = False
@@ -358,7 +354,6 @@ Public Class tfsdrs_drsProxyWit
 
     Public Function synchronizeProxy(ByRef xml_node As Xml.XmlNode, ByRef ds As DocumentService, ByRef tfs As TeamFoundationServer, ByRef errMsg As String) As Boolean
         Dim PrxyDoc As IWorkItemDocument = Nothing
-        Dim isChanged As Boolean = False
 
         synchronizeProxy = False
         Try
@@ -370,7 +365,7 @@ Public Class tfsdrs_drsProxyWit
             Me._proxyDoc = PrxyDoc
             Me._proxyObj = PrxyDoc.Item
 
-            isChanged = setData(xml_node, errMsg)
+            setData(xml_node, errMsg)
 
             ' The timestamp is written after the data fields, so it is updated even when no
             ' synchronized field changed.
