@@ -1125,8 +1125,7 @@ Private _menuFrm As tfsdrs_MenuForm
 
 
                         If makeLinks Then
-                            Dim tempUrl As String = xmlObjNode.Attributes("URL").Value
-                            Dim doorsUrls2 As String = tempUrl
+                            Dim doorsUrl As String = xmlObjNode.Attributes("URL").Value
                             Dim link As tfsdrs_Link = Nothing
                             Dim xmlObj As String
                             Dim xml_doc As System.Xml.XmlDocument
@@ -1140,7 +1139,7 @@ Private _menuFrm As tfsdrs_MenuForm
 
                             link.Log = Me.log
                             For Each workItemDocument In valueCollection
-                                linkCreated = link.createLink(tempUrl, _
+                                linkCreated = link.createLink(doorsUrl, _
                                                               docSvc, _
                                                               workItemDocument.Item, _
                                                               tsServer, _
@@ -1161,7 +1160,7 @@ Private _menuFrm As tfsdrs_MenuForm
 
                                 ' Each task is recorded in DOORS as a series of its own, so
                                 ' FirstAndLastInSeries is used.
-                                doorsClass.createWorkItemLink(doorsUrls2, workItemDocument.Item, 1, tfsdrs_Doors.DRS_SYNCH_SERIES.FirstAndLastInSeries, errMsg)
+                                doorsClass.createWorkItemLink(doorsUrl, workItemDocument.Item, 1, tfsdrs_Doors.DRS_SYNCH_SERIES.FirstAndLastInSeries, errMsg)
                                 workItemDocument.Release(Me)
                                 System.Windows.Forms.Application.DoEvents()
 

@@ -137,16 +137,16 @@ Public Class tfsdrs_mainFrm
     End Sub
 
     Public Sub AddLinkToForm(ByRef wit As WorkItem, ByRef lnk As Link)
-        Dim linkMGR As New tfsdrs_Link
+        Dim tfsLnk As New tfsdrs_Link
         Dim item As ListViewItem
         Dim comment As String = ""
         Dim Ltitle As String = ""
         Dim Ldescription As String = ""
-        linkMGR.initialize(wit, lnk)
+        tfsLnk.initialize(wit, lnk)
 
-        Ltitle = linkMGR.getTitle
-        Ldescription = linkMGR.getDescription
-        comment = linkMGR.getComment
+        Ltitle = tfsLnk.getTitle
+        Ldescription = tfsLnk.getDescription
+        comment = tfsLnk.getComment
         item = New ListViewItem
         ' The count is read before the Add, so the numbers run 0, 1, 2 for the first three links.
         item.Text = tfsdrs_LinkListView.Items.Count.ToString
@@ -155,7 +155,7 @@ Public Class tfsdrs_mainFrm
         item.SubItems.Add(Ldescription)
         item.SubItems.Add(comment)
         ' Delete Link and double-click read this tfsdrs_Link back from the Tag.
-        item.Tag = linkMGR
+        item.Tag = tfsLnk
         tfsdrs_LinkListView.Items.Add(item)
     End Sub
 
