@@ -56,7 +56,7 @@ Public Class Ide
     End Sub
 End Class
 
-''' <summary>Part 002: the add-in, its menu window and its interface window, driven as Visual Studio drives them.</summary>
+''' <summary>The add-in (TFS_DOORS_addin2), its menu window and its interface window, driven as Visual Studio drives them.</summary>
 Public Class AddinTests
 
     Private Shared Function Rows(ByVal list As ListView) As List(Of String())

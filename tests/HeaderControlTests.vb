@@ -1,7 +1,7 @@
 Imports Microsoft.TeamFoundation.WorkItemTracking.Client
 Imports TFS_DOORS_WitHeaderControl
 
-''' <summary>Part 004: the DOORS badge on the work item form.</summary>
+''' <summary>The DOORS badge on the work item form (TFS_DOORS_WitHeaderControl).</summary>
 Public Class HeaderControlTests
     <Fact>
     Public Sub DragBadgeOntoDoorsObject_MakesTheLinksOncePerPress()

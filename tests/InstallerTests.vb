@@ -23,7 +23,7 @@ Public Class MonoRegistry
 End Class
 
 ''' <summary>
-''' Part 003: the setup's custom action, driven as installutil drives it, on DOORS installations,
+''' The setup's custom action (installerCustomAction), driven as installutil drives it, on DOORS installations,
 ''' product files (beside DOORS under Telelogic, where the action looks) and registry keys made in a
 ''' temporary folder.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports Microsoft.TeamFoundation.WorkItemTracking.Client
 Imports TFS_DOORS_LinkControl
 Imports VisualStudioStandIn
 
-''' <summary>Part 001: the link dialog control of a DOORS link, opened by the work item window.</summary>
+''' <summary>The link dialog control of a DOORS link (TFS_DOORS_LinkControl), opened by the work item window.</summary>
 Public Class LinkControlTests
 
     ''' <summary>Opens a work item's link (by default work item 1's link to BR-1) in its dialog, as the link dialog does.</summary>

@@ -3,7 +3,7 @@ Imports Microsoft.VisualStudio.TeamFoundation.WorkItemTracking
 Imports TFS_DOORS_WitTabControl
 Imports VisualStudioStandIn
 
-''' <summary>Part 005: the work item form's "DOORS Links" tab, sited by the work item window.</summary>
+''' <summary>The work item form's "DOORS Links" tab (TFS_DOORS_WitTabControl), sited by the work item window.</summary>
 Public Class TabControlTests
 
     ''' <summary>The window's DOORS Links tab, brought to the front as a user does.</summary>

@@ -1,6 +1,6 @@
 Imports TFS_DOORS_WitTabControl
 
-''' <summary>Part 005: the shared rules the jobs rest on.</summary>
+''' <summary>The shared rules the jobs rest on (TFS_DOORS_WitTabControl).</summary>
 Public Class UtilsTests
     <Fact>
     Public Sub CenterMsg_TakesTwoToFiveLinesAndDropsEmptyOnes()
