@@ -18,10 +18,10 @@ Public Class UtilsTests
         Dim h As New Host
         Dim drs As New tfsdrs_Doors(Nothing)
         Dim errMsg As String = ""
-        Assert.Equal("", drs.getRequirementInfo("doors://localhost/none", 2, errMsg))
+        Assert.Equal("", drs.getRequirementInfo("doors://localhost/none", DoorsTypeLibrary.I_TYPE.Requirement, errMsg))
         Assert.StartsWith("ERROR: ", errMsg)
         errMsg = "kept"
-        Assert.Contains("Object Id=""BR-1""", drs.getRequirementInfo(h.Url(1), 2, errMsg).Replace("Name=""Object Id"" Value", "Object Id"))
+        Assert.Contains("Object Id=""BR-1""", drs.getRequirementInfo(h.Url(1), DoorsTypeLibrary.I_TYPE.Requirement, errMsg).Replace("Name=""Object Id"" Value", "Object Id"))
         Assert.Equal("kept", errMsg)
         Assert.Equal({"Object Id", "Module", "Object Heading", "Object Text", "Priority"}, drs.staticList.Cast(Of String).ToArray)
     End Sub
