@@ -404,8 +404,8 @@ Public Class tfsdrs_Manager
                     If Me.m_cancelPressed Then
                         GoTo badExit
                     End If
-                    ' A return code of TFS_SKIP skips the DOORS-side update for this link. Any other code
-                    ' pushes the link back to DOORS.
+                    ' A return code of TFS_SKIP skips the DOORS-side update for this link. Any other
+                    ' code pushes the link back to DOORS.
                     If (syncRc <> Utils.TFS_SKIP) Then
                         If (msg.Length > 0) Then
                             doLog(msg)

@@ -1261,8 +1261,8 @@ Private _menuFrm As tfsdrs_MenuForm
 
                         synchronized = link.SynchLink(docSvc, tsServer, reportStatus, linkStatus)
                     End If
-                    ' A status of TFS_SKIP skips writing the link back to DOORS. The first link that is
-                    ' written starts the series, and later links are sent as DuringSeries.
+                    ' A status of TFS_SKIP skips writing the link back to DOORS. The first link that
+                    ' is written starts the series, and later links are sent as DuringSeries.
                     If linkStatus <> Utils.TFS_SKIP Then
 
                         If reportStatus.Length > 0 Then
